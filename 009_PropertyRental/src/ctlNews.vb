@@ -1,0 +1,36 @@
+Public Class ctlNews
+    Inherits System.Windows.Forms.UserControl
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' Checking a box that is already checked raises no CheckedChanged, so the page status is set
+    ''' only when typing starts on an unchecked page.
+    ''' </summary>
+    Private Sub txtDetails_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDetails.TextChanged
+        Me.chkPageActive.Checked = True
+        g_news.details = Me.txtDetails.Text
+    End Sub
+
+    Private Sub ctlNews_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Fill the box right after subscribing; later outside edits arrive through changed.
+        AddHandler g_news.changed, AddressOf DetailsChanged
+        DetailsChanged()
+    End Sub
+
+    Private Sub DetailsChanged()
+        Me.txtDetails.Text = g_news.details
+    End Sub
+
+    Private Sub chkPageActive_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPageActive.CheckedChanged
+        g_common.SetPageStatus(CRentalCommon.ENABLE_PAGE.NEWS, Me.chkPageActive.Checked)
+    End Sub
+
+    Private Sub imgSpellCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgSpellCheck.Click
+
+    End Sub
+
+End Class
