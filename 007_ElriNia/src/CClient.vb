@@ -86,6 +86,7 @@ Public Class CClient
         m_connection_number_factory += 1
         m_client_id = m_connection_number_factory
         m_client = client
+        m_connection_status = STATUS_TYPES.CONNECTED
     End Sub
 
     Public Sub Connect(Optional ByVal address As String = "", Optional ByVal port As Integer = 0)
