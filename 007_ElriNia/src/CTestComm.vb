@@ -201,7 +201,10 @@ Imports System.Windows.Forms
 	End Sub
 
 	Private Sub OnServerDataInEvent(ByVal client_id As Integer, ByVal data As String)
-		m_server_data.Add(data)
+		' Locked because each client's data comes in on its own thread.
+		SyncLock m_server_data
+			m_server_data.Add(data)
+		End SyncLock
 		' Echoes only to the sender. An id of 0 would make the server broadcast to every client.
 		m_server.Send(client_id, data)
 	End Sub
@@ -230,8 +233,9 @@ Imports System.Windows.Forms
 			AddHandler m_client.ConnectionStatusChanged, AddressOf OnClientConnectionStatusChanged
 		End Sub
 		Public Sub Connect()
-			' Waits up to NUM_THREADS timeout units for CONNECTED.
-			Dim timeout As New CTimeOut(NUM_THREADS)
+			' Waits up to NUM_THREADS * 2 timeout units for CONNECTED, enough for the client's one
+			' reconnect (10 s sleep, then Connect's 1 s) when the server was not listening yet.
+			Dim timeout As New CTimeOut(NUM_THREADS * 2)
 			m_client.Connect(m_server, m_port)
 			While m_client.STATUS <> CClient.STATUS_TYPES.CONNECTED And Not timeout.timed_out
 				Application.DoEvents()
