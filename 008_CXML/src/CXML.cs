@@ -237,7 +237,7 @@ namespace CXML
         /// Ret Val: result_struct
         /// </summary>
 
-        public result_struct XML2Hash(ref Hashtable data_hash, string section)
+        public result_struct XML2Hash(ref Hashtable data_hash, string section, string sub_section = "")
         {
             bool found_main = false;
             XmlElement main_node = null;
@@ -255,6 +255,9 @@ namespace CXML
                     if (Operators.CompareString(((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk).Name, section, false) == 0)
                     {
                         main_node = (XmlElement)((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk);
+                        if (sub_section != "")
+                            foreach (XmlNode sub_node in main_node.ChildNodes)
+                                if (sub_node.Name == sub_section) { main_node = (XmlElement)sub_node; break; }
                         found_main = true;
                     }
                 }
