@@ -118,7 +118,7 @@ Public Class MainForm
 					x = x & "</MAIN></NEW>" & vbCrLf
 
 					' Relative path, resolved against the current working directory.
-					SaveXMLFile("PropertyRental\Data\common.data", x)
+					SaveXMLFile("PropertyRental\data\COMMON.data", x)
 				End If
 			End If
 		End If
