@@ -108,6 +108,7 @@ Public Class CBaseEngine
         Dim hash As New Hashtable
         Dim in_dp As CDataPackage
         Dim cdp As New CDataPackage
+        Dim result As result_struct
 
         ' Sending this side's version means the reply holds only objects stamped after it.
         hash("VERSION") = m_collection.version.ToString

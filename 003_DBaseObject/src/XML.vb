@@ -34,6 +34,14 @@ Public Class XMLExportAttribute
         EX_LONG
         EX_INTEGER_ARRAY
         EX_DECIMAL
+        ' The names PropertyRental uses; collection fields there hold integer ids.
+        XT_STRING = EX_STRING
+        EXPORT_STRING = EX_STRING
+        XT_BOOLEAN = EX_BOOLEAN
+        XT_INTEGER = EX_INTEGER
+        EXPORT_NUMBER = EX_INTEGER
+        XT_COLLECTION = EX_INTEGER_COLLECTION
+        EXPORT_COLLECTION = EX_INTEGER_COLLECTION
     End Enum
     ''' <summary>
     ''' Only fields can carry this attribute, and m_name and m_type are fixed when it is declared.
