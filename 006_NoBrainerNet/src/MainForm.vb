@@ -53,7 +53,7 @@ Public Class MainForm
             Exit Sub
         End If
 
-        g_url = g_rewh & "/" & g_common.title
+        g_url = g_solmefen & "/" & g_common.title
 
         txtURL.Text = g_url
 
