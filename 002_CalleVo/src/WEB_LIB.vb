@@ -1,8 +1,8 @@
 Public Module WEB_LIB
     ''' <summary>
-    ''' Opens the address (a web address or a local page) in the system's browser.
+    ''' Opens the address (a web address or a local page) in the system's browser, through xdg-open.
     ''' </summary>
     Public Sub OpenWebBrowser(ByVal url As String)
-        System.Diagnostics.Process.Start(url)
+        System.Diagnostics.Process.Start("xdg-open", Chr(34) & url & Chr(34))
     End Sub
 End Module
