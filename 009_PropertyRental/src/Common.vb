@@ -22,8 +22,8 @@ Public Module Common
     Public g_solmefen As String = "http://www.sitehost.example"
     Public g_telnetia As String = "http://www.softwarestore.example"
     ''' <summary>
-    ''' These are built once when the module initialises. Assigning g_solmefen or g_telnetia later
-    ''' does not change g_url or g_buy_url.
+    ''' These are built when the module initialises and again in InitVariables, once it has read
+    ''' g_solmefen and g_telnetia from the settings. A later assignment does not change them.
     ''' </summary>
     Public g_url As String = g_solmefen & "/"
     Public g_buy_url As String = g_telnetia & "/Shop/BuyIt.aspx"
@@ -56,6 +56,12 @@ Public Module Common
 Public Sub InitVariables()
         g_this_plugin_app_path = Application.StartupPath.ToString & "\PropertyRental\"
         g_app_path = Application.StartupPath.ToString & "\"
+        ' NoBrainerNet.exe.config may name other addresses; unset, the values above stay.
+        Dim settings As System.Collections.Specialized.NameValueCollection = System.Configuration.ConfigurationManager.AppSettings
+        If settings("g_solmefen") <> "" Then g_solmefen = settings("g_solmefen")
+        If settings("g_telnetia") <> "" Then g_telnetia = settings("g_telnetia")
+        g_url = g_solmefen & "/"
+        g_buy_url = g_telnetia & "/Shop/BuyIt.aspx"
     End Sub
 
 #Region "Init, Save, Load"

@@ -1,0 +1,96 @@
+Imports NUnit.Framework
+
+''' <summary>
+''' NoBrainerNet's version check against the TelneTia stand-in (stubs/TelneTia) started here on a
+''' free port; the program's folder is a new temporary one holding version.xml (version 3).
+''' </summary>
+<TestFixture()> Public Class TelneTiaTests
+    Private m_server As TelneTia.TelneTiaServer
+    Private m_folder As String
+    Private Const VERSION_XML As String = "<?xml version=""1.0"" encoding=""UTF-8"" ?><VERSION><MAIN><VERSION>{0}</VERSION></MAIN></VERSION>"
+
+    <SetUp()> Public Sub StartStandIn()
+        m_folder = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(IO.Path.Combine(m_folder, "PropertyRental/data"))
+        IO.File.WriteAllText(IO.Path.Combine(m_folder, "version.xml"), String.Format(VERSION_XML, 3))
+        m_app_path = m_folder & "\"
+        PropertyRental.Common.g_this_plugin_app_path = m_folder & "\PropertyRental\"
+        PropertyRental.Common.g_common.title = "Miller"
+        PropertyRental.Common.g_common.Save(m_folder & "\PropertyRental\data\COMMON.data")
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim port As Integer = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        m_server = New TelneTia.TelneTiaServer(port, IO.Path.Combine(m_folder, "store"))
+        m_server.Start()
+        PropertyRental.Common.g_telnetia = "http://127.0.0.1:" & port
+    End Sub
+
+    <TearDown()> Public Sub StopStandIn()
+        m_server.Stop()
+    End Sub
+
+    Private Function CheckVersion() As String
+        Return PropertyRental.MessageBoxes.Answering(AddressOf New frmCheckVersion().CheckForUpgrade)
+    End Function
+
+    <Test()> Public Sub VersionCheckGivesTheSeatsPaidFor()
+        PropertyRental.Common.g_common.seats = 5
+        Assert.AreEqual("", CheckVersion())
+        Assert.AreEqual(0, PropertyRental.Common.g_common.seats)
+    End Sub
+
+    <Test()> Public Sub ServerAwayGivesTheDemoMessage()
+        m_server.Stop()
+        Assert.AreEqual("Error. Cannot connect to the NoBrainerServer. This version will now run as a demo version until it can connect.", CheckVersion())
+    End Sub
+
+    ''' <summary>
+    ''' The whole program, run from its own copy pointed at the stand-in by its config file: a newer
+    ''' version held is downloaded and run, and the program ends.
+    ''' </summary>
+    <Test()> Public Sub NewerVersionIsDownloadedAndRun()
+        Dim bin As String = IO.Path.GetDirectoryName(GetType(MainForm).Assembly.Location)
+        For Each file As String In IO.Directory.GetFiles(bin, "*.dll")
+            IO.File.Copy(file, IO.Path.Combine(m_folder, IO.Path.GetFileName(file)))
+        Next
+        IO.File.Copy(IO.Path.Combine(bin, "NoBrainerNet.exe"), IO.Path.Combine(m_folder, "NoBrainerNet.exe"))
+        Dim config As String = IO.File.ReadAllText(IO.Path.Combine(bin, "NoBrainerNet.exe.config"))
+        IO.File.WriteAllText(IO.Path.Combine(m_folder, "NoBrainerNet.exe.config"), config.Replace("""g_telnetia"" value=""""", """g_telnetia"" value=""" & PropertyRental.Common.g_telnetia & """"))
+        Dim upgrades As String = IO.Path.Combine(m_folder, "store/upgrades")
+        IO.Directory.CreateDirectory(upgrades)
+        IO.File.Copy(IO.Path.Combine(bin, "TelneTia.exe"), IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"))
+        IO.File.WriteAllText(IO.Path.Combine(upgrades, "version.xml"), String.Format(VERSION_XML, 4))
+        Dim start As New ProcessStartInfo("mono", """" & IO.Path.Combine(m_folder, "NoBrainerNet.exe") & """")
+        start.WorkingDirectory = m_folder
+        start.UseShellExecute = False
+        start.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim program As Process = Process.Start(start)
+        Dim ended As Boolean = program.WaitForExit(60000)
+        If Not ended Then program.Kill()
+        Assert.IsTrue(ended)
+        FileAssert.AreEqual(IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"), IO.Path.Combine(m_folder, "UpgradeNoBrainer.exe"))
+    End Sub
+
+    <Test()> Public Sub ApartmentsAreHeldToTheSeatsPaidFor()
+        m_server.SetSeats("Miller", 1)
+        CheckVersion()
+        Dim location As New PropertyRental.CLocationCollection.CLocation
+        Dim building As New PropertyRental.CPropertyCollection.CProperty
+        PropertyRental.Common.g_units.Clear()
+        PropertyRental.Common.g_locations.Add(location)
+        PropertyRental.Common.g_properties.Add(building)
+        location.AddProperty(building.id)
+        Dim tree As New PropertyRental.ctlTree
+        Dim frm As New Form
+        frm.Controls.Add(tree)
+        frm.Show()
+        tree.SetSelected(CType(tree.Controls.Find("tvView", True)(0), TreeView), building.id)
+        Dim add_unit As Control = tree.Controls.Find("picAddUnit", True)(0)
+        Dim click As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.AreEqual("", PropertyRental.MessageBoxes.Answering(Sub() click.Invoke(add_unit, New Object() {EventArgs.Empty})))
+        Assert.AreEqual("You cannot exceed the maximum number of Apartments that your service agreement allows(1).", PropertyRental.MessageBoxes.Answering(Sub() click.Invoke(add_unit, New Object() {EventArgs.Empty})))
+        Assert.AreEqual(1, PropertyRental.Common.g_units.Count)
+        frm.Dispose()
+    End Sub
+End Class
