@@ -82,12 +82,12 @@ Imports NUnit.Framework
         PropertyRental.Common.g_properties.Add(building)
         location.AddProperty(building.id)
         Dim tree As New PropertyRental.ctlTree
-        Dim frm As New Form
+        Dim frm As New System.Windows.Forms.Form
         frm.Controls.Add(tree)
         frm.Show()
-        tree.SetSelected(CType(tree.Controls.Find("tvView", True)(0), TreeView), building.id)
-        Dim add_unit As Control = tree.Controls.Find("picAddUnit", True)(0)
-        Dim click As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        tree.SetSelected(CType(tree.Controls.Find("tvView", True)(0), System.Windows.Forms.TreeView), building.id)
+        Dim add_unit As System.Windows.Forms.Control = tree.Controls.Find("picAddUnit", True)(0)
+        Dim click As Reflection.MethodInfo = GetType(System.Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Assert.AreEqual("", PropertyRental.MessageBoxes.Answering(Sub() click.Invoke(add_unit, New Object() {EventArgs.Empty})))
         Assert.AreEqual("You cannot exceed the maximum number of Apartments that your service agreement allows(1).", PropertyRental.MessageBoxes.Answering(Sub() click.Invoke(add_unit, New Object() {EventArgs.Empty})))
         Assert.AreEqual(1, PropertyRental.Common.g_units.Count)
