@@ -69,6 +69,7 @@ Imports NUnit.Framework
         Dim ended As Boolean = program.WaitForExit(60000)
         If Not ended Then program.Kill()
         Assert.IsTrue(ended)
+        Assert.AreEqual(0, program.ExitCode)
         FileAssert.AreEqual(IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"), IO.Path.Combine(m_folder, "UpgradeNoBrainer.exe"))
     End Sub
 

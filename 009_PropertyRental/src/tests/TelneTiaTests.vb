@@ -50,7 +50,7 @@ Imports NUnit.Framework
         IO.File.WriteAllText(g_this_plugin_app_path & "data\index.html", "<HTML>Jones Rentals</HTML>")
         Dim files As New CSendFiles(g_telnetia & "/TelneTia/SendUnitData.aspx", g_common.title, "UPLOAD-CODE-PLACEHOLDER")
         files.AddFile(g_this_plugin_app_path & "data\index.html", "DATA")
-        Assert.AreEqual(0, files.SendFiles().code)
+        Assert.AreEqual(CalleVo.RESULTS.RESULT_CODES.RES_OK, files.SendFiles().code)
         Assert.AreEqual("<HTML>Jones Rentals</HTML>", New Net.WebClient().DownloadString(g_solmefen & "/Jones/"))
     End Sub
 
@@ -61,7 +61,7 @@ Imports NUnit.Framework
         Assert.AreEqual(CalleVo.RESULTS.RESULT_CODES.RESULT_CODE_WEBSERVICE_FAILED, files.SendFiles().code)
     End Sub
 
-    ''' <summary>Opens the TelneTia window on the listed apartments and presses Save.</summary>
+    ''' <summary>Opens the TelneTia window on an apartment, ticks it for listing, presses Save.</summary>
     Private Function PostListing() As String
         g_units.Clear()
         Dim unit As New CUnitCollection.CUnit
@@ -70,6 +70,7 @@ Imports NUnit.Framework
         g_units.Add(unit)
         Dim frm As New frmTelneTia
         frm.Show()
+        CType(frm.panUnits.Controls(0), ucTelneTia).chkActive.Checked = True
         PostListing = MessageBoxes.Answering(AddressOf frm.cmdSave.PerformClick)
         frm.Dispose()
     End Function
