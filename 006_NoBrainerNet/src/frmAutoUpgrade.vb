@@ -7,7 +7,7 @@ Public Class frmAutoUpgrade
     Private Sub tmrStartDownload_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrStartDownload.Tick
         tmrStartDownload.Enabled = False
         If MWebClient.DownloadFile(PropertyRental.Common.g_telnetia + "/upgrades/UpgradeNoBrainer.exe", m_app_path + "UpgradeNoBrainer.exe") Then
-            Shell(m_app_path & "upgradenobrainer.exe", AppWinStyle.NormalFocus)
+            Shell(m_app_path & "UpgradeNoBrainer.exe", AppWinStyle.NormalFocus)
             End
         End If
 
