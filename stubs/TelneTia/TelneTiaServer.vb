@@ -41,7 +41,7 @@ Public Class TelneTiaServer
     End Sub
 
     Public Sub [Stop]()
-        m_listener.Close()
+        m_listener.Stop()
     End Sub
 
     ''' <summary>Records a paid apartment count for a user; nothing else does.</summary>
