@@ -142,8 +142,10 @@ Public Class CBasicObject
 
                                 Dim output As New Collection
                                 ' Items are joined with ":::", so an item containing that text
-                                ' comes back as several items. Empty text yields one empty item.
+                                ' comes back as several items. An empty list is saved as no text
+                                ' and comes back empty.
                                 Dim data() As String = Split(CXML.MXML.URLDecode(CStr(data_hash(mattr.m_name))), ":::")
+                                If CStr(data_hash(mattr.m_name)) = "" Then data = New String() {}
                                 Dim item As String
                                 For Each item In data
                                     output.Add(item)
