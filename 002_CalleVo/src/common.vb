@@ -122,9 +122,10 @@ Public Module FileLib
                 result.details = "file is blank"
                 Return ""
             End If
-            FileOpen(file, filename, OpenMode.Binary)
-            ' InputString takes filelen characters in one call, which reaches EOF. So for a
-            ' non-empty file the body runs once.
+            ' Opened as text, so it is read in the encoding SaveDataFile writes (a character
+            ' may take several bytes). InputString takes up to filelen characters in one call,
+            ' which reaches EOF. So for a non-empty file the body runs once.
+            FileOpen(file, filename, OpenMode.Input)
             While (Not EOF(file))
                 data = InputString(file, filelen)
             End While
