@@ -66,12 +66,12 @@ Public Class CDataPackage
         Get
             Dim hash As New Hashtable
             Dim out_data As String = ""
-            ' Only these five fields are written; out_data, user_code, mess_type, is_request and
-            ' send_to_all_clients are not.
+            ' Only these five fields are written, out_data as DATA (the receiver's in_data);
+            ' in_data, user_code, mess_type, is_request and send_to_all_clients are not.
             hash.Item("ENGINE") = m_engine
             hash.Item("DIRECTIVE") = m_directive
             hash.Item("TRANSMISSION_ID") = CStr(m_transmission_id)
-            hash.Item("DATA") = Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(m_in_data))
+            hash.Item("DATA") = Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(m_out_data))
             hash.Item("CLIENT_ID") = m_client_id
 
             out_data = MXML.AssembleXML("TRANMISSION", MXML.BuildXML(hash, ""), "", "")

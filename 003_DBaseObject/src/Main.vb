@@ -79,6 +79,8 @@ Public Class CSync
     Private m_sync_objects As New Hashtable
     Private m_comm_server As ElriNia.CServer
     Private m_comm_client As ElriNia.CClient
+    ' Requests waiting in Send, by TRANSMISSION_ID: Nothing until DataIn hands over the reply.
+    Private m_replies As New Hashtable
     Private Sub NotifyClientsofUpdate()
 
     End Sub
@@ -99,6 +101,11 @@ Public Class CSync
     End Sub
     Public Function Send(ByVal cdp As CDataPackage) As CDataPackage
         Dim ret_cdp As New CDataPackage
+        If cdp.is_request Then
+            SyncLock m_replies
+                m_replies(cdp.transmission_id) = Nothing
+            End SyncLock
+        End If
         ' A comm client, when set, takes precedence. Otherwise the server sends to cdp.client_id,
         ' so one of the two setters must have been called first.
         If m_comm_client Is Nothing Then
@@ -106,6 +113,17 @@ Public Class CSync
         Else
             '--We're probably running without a server
             m_comm_client.Send(cdp.xml)
+        End If
+        ' A request returns its reply, or Nothing when none comes within 5 seconds.
+        If cdp.is_request Then
+            Dim time_out As New CTimeOut(5)
+            Do While m_replies(cdp.transmission_id) Is Nothing And Not time_out.timed_out
+                Thread.Sleep(10)
+            Loop
+            SyncLock m_replies
+                ret_cdp = m_replies(cdp.transmission_id)
+                m_replies.Remove(cdp.transmission_id)
+            End SyncLock
         End If
         Return ret_cdp
     End Function
@@ -175,6 +193,13 @@ Public Class CSync
         Dim cdp As CDataPackage
         '--Package up everything
         cdp = New CDataPackage(client_id, data)
+        ' A reply to a request waiting in Send goes to that Send, not to an engine.
+        SyncLock m_replies
+            If m_replies.Contains(cdp.transmission_id) Then
+                m_replies(cdp.transmission_id) = cdp
+                Exit Sub
+            End If
+        End SyncLock
         If cdp.engine = "" Then
             cdp.out_data = "blank engine"
         Else
