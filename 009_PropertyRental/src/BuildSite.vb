@@ -68,19 +68,19 @@ Public Class frmBuildSite
         System.Windows.Forms.Application.DoEvents()
 
         ' These calls only queue files. Nothing is uploaded until SendFiles runs.
-        SendDirectoryFiles(g_this_plugin_app_path & "Data", "DATA")
+        SendDirectoryFiles(g_this_plugin_app_path & "data", "DATA")
 
         'Send all Images Dir files
         Me.txtDetails.Text &= vbCrLf & "Sending Images Dir..."
         System.Windows.Forms.Application.DoEvents()
 
-        SendDirectoryFiles(g_this_plugin_app_path & "Data\Images", "IMAGES")
+        SendDirectoryFiles(g_this_plugin_app_path & "data\images", "IMAGES")
 
         'Send all Include Dir files
         Me.txtDetails.Text &= vbCrLf & "Sending Includes Dir..."
         System.Windows.Forms.Application.DoEvents()
 
-        SendDirectoryFiles(g_this_plugin_app_path & "Data\Includes", "INCLUDES")
+        SendDirectoryFiles(g_this_plugin_app_path & "data\Includes", "INCLUDES")
 
         Me.txtDetails.Text &= vbCrLf & "Finalizing (This may take a minute or two)..." & vbCrLf
         System.Windows.Forms.Application.DoEvents()

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Collection of CImage objects, each stored as Data\&lt;id&gt;.jpg under the plug-in path.
+''' Collection of CImage objects, each stored as data\&lt;id&gt;.jpg under the plug-in path.
 ''' </summary>
 Public Class CImageCollection
     Inherits DBaseObject.CBasicCollection
@@ -27,7 +27,7 @@ Public Class CImageCollection
         Public Function AddImage(ByVal filename As String) As Integer
             ' Scales the image using the 320 and 200 arguments and saves it as a file named after
             ' the current m_id.
-            ResizeAndSaveImage(filename, 320, 200, g_this_plugin_app_path & "Data\" & CStr(m_id) & ".jpg", "")
+            ResizeAndSaveImage(filename, 320, 200, g_this_plugin_app_path & "data\" & CStr(m_id) & ".jpg", "")
 
             ' Keeps the text after the last backslash. For example, "C:\pics\a.jpg" gives "a.jpg",
             ' and a name without a backslash is kept whole.
@@ -42,7 +42,7 @@ Public Class CImageCollection
         ''' </summary>
         Public Overrides Sub Remove()
             Try
-                Kill(g_this_plugin_app_path & "Data\" & CStr(m_id) & ".jpg")
+                Kill(g_this_plugin_app_path & "data\" & CStr(m_id) & ".jpg")
             Catch ex As Exception
 
             End Try
@@ -105,7 +105,7 @@ Public Class CImageCollection
             End Function
 
             Public Function GetImage() As Bitmap
-                Dim filename As String = g_this_plugin_app_path & "Data\" & CStr(m_id) & ".jpg"
+                Dim filename As String = g_this_plugin_app_path & "data\" & CStr(m_id) & ".jpg"
                 Dim img As Bitmap
 
                 ' Returns Nothing when no file is stored for this id.
