@@ -112,7 +112,8 @@ Public Class CImageCollection
                 If Not System.IO.File.Exists(filename) Then Exit Function
 
                 ' Bitmap.FromFile keeps the file locked for as long as the bitmap exists.
-                img = CType(Bitmap.FromFile(filename), Bitmap)
+                ' GDI+ opens the file itself, past MONO_IOMAP, so the backslashes are made the system's separator.
+                img = CType(Bitmap.FromFile(filename.Replace("\"c, IO.Path.DirectorySeparatorChar)), Bitmap)
 
                 Return (img)
             End Function

@@ -87,7 +87,8 @@ Public Module image_lib
             Kill(new_filename)
         Catch ex As Exception
         End Try
-        bm_out.Save(new_filename, Drawing.Imaging.ImageFormat.Jpeg)
+        ' GDI+ opens the file itself, past MONO_IOMAP, so the backslashes are made the system's separator.
+        bm_out.Save(new_filename.Replace("\"c, IO.Path.DirectorySeparatorChar), Drawing.Imaging.ImageFormat.Jpeg)
 
         ' Release temporary objects.
         bm_in.Dispose()
