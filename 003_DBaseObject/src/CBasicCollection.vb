@@ -253,7 +253,8 @@ Public Class CBasicCollection
         Dim xml As String
 
         xml = ""
-        xml = Me.GetXML
+        ' The base export: CUnitCollection's GetXML keeps only units listed on TelneTia, which saving must not drop.
+        xml = MyClass.GetXML
         Try
             hfile = FreeFile()
             FileOpen(hfile, filename, OpenMode.Output)
