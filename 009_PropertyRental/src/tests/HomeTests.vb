@@ -3,6 +3,7 @@ Imports NUnit.Framework
 <TestFixture()> Public Class HomeTests
     Private m_form As Form
     Private m_home As ctlHome
+    Private WithEvents m_answer As New Timer With {.Interval = 200}
 
     <OneTimeSetUp()> Public Sub ShowHome()
         m_form = New Form
@@ -24,6 +25,18 @@ Imports NUnit.Framework
     Private Sub SelectInTree(ByVal id As Integer)
         m_home.CtlTree1.SetSelected(m_home.CtlTree1.tvView, id)
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Answers Yes to the tree's delete question, as its user would.
+    ''' </summary>
+    Private Sub AnswerYes(ByVal sender As Object, ByVal e As EventArgs) Handles m_answer.Tick
+        For Each f As Form In Application.OpenForms
+            If f.Modal Then
+                f.DialogResult = DialogResult.Yes
+                Exit Sub
+            End If
+        Next
     End Sub
 
     <Test()> Public Sub TreeSelectionShowsThatItemsEditor()
@@ -50,6 +63,13 @@ Imports NUnit.Framework
         Assert.IsFalse(m_home.CtlProperty1.Visible)
         Assert.IsTrue(m_home.CtlUnit1.Visible)
         Assert.AreSame(u, m_home.CtlUnit1.unit)
+
+        ' Deleting raises ItemSelected with NONE first, which leaves no editor shown.
+        m_answer.Start()
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(m_home.CtlTree1.picDelete, New Object() {EventArgs.Empty})
+        m_answer.Stop()
+        Assert.IsNull(g_units.GetFromID(u.id))
+        Assert.IsFalse(m_home.CtlUnit1.Visible)
     End Sub
 
     <Test()> Public Sub LocationEditedComesBackAfterSaveAndLoad()
