@@ -74,7 +74,7 @@ Public Class frmBuildSite
         Me.txtDetails.Text &= vbCrLf & "Sending Images Dir..."
         System.Windows.Forms.Application.DoEvents()
 
-        SendDirectoryFiles(g_this_plugin_app_path & "Data\Images", "IMAGES")
+        SendDirectoryFiles(g_this_plugin_app_path & "data\images", "IMAGES")
 
         'Send all Include Dir files
         Me.txtDetails.Text &= vbCrLf & "Sending Includes Dir..."
