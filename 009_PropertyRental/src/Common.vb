@@ -791,11 +791,11 @@ Public Sub InitVariables()
 
         If value Is Nothing Then Return Nothing
         value = value.Replace(vbLf, "")
-        value = value.Replace("<BR>", "")
+        value = value.Replace("<BR>", vbCr)
 
-        ' Line feeds and <BR> are removed first, so both CRLF and CR endings split on CR. For
-        ' example, Beach<BR>, CRLF, Park gives <LI>Beach</LI><LI>Park</LI>. Empty lines are
-        ' dropped, and only list items are returned, with no enclosing list tag.
+        ' Line feeds are removed and each <BR> (the templater's mark of a line end) becomes a CR,
+        ' so the text splits on CR. For example, Beach<BR>Park gives <LI>Beach</LI><LI>Park</LI>.
+        ' Empty lines are dropped, and only list items are returned, with no enclosing list tag.
         lines = Split(value, vbCr)
         For Each line In lines
             If line <> "" Then sb_poi.Append("<LI>" & line & "</LI>")
