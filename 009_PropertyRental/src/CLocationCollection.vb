@@ -42,11 +42,12 @@ Public Class CLocationCollection
 
 
         ''' <summary>
-        ''' Removes every listed unit from g_units and the map image from g_images.
+        ''' Removes every listed building from g_properties (and so their units and images) and the
+        ''' map image from g_images.
         ''' </summary>
         Public Overrides Sub Remove()
             For Each unit_id As Integer In m_properties
-                g_units.Remove(unit_id)
+                g_properties.Remove(unit_id)
             Next
             g_images.Remove(m_map)
         End Sub

@@ -86,4 +86,15 @@ Imports NUnit.Framework
         Assert.AreEqual(g_common.seats, g_units.Count)
         Assert.AreEqual(1, m_messages)
     End Sub
+
+    <Test()> Public Sub DeletingALocationTakesItsBuildingsAndTheirApartments()
+        Dim location_id As Integer = ClickTree(m_tree.picAddLocation)
+        Dim property_id As Integer = ClickTree(m_tree.picAddProperty)
+        g_common.seats = g_units.Count + 1
+        Dim unit_id As Integer = ClickTree(m_tree.picAddUnit)
+        g_locations.Remove(location_id)
+
+        Assert.IsNull(g_properties.GetFromID(property_id))
+        Assert.IsNull(g_units.GetFromID(unit_id))
+    End Sub
 End Class
