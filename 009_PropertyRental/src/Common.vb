@@ -22,8 +22,8 @@ Public Module Common
     Public g_solmefen As String = "http://www.sitehost.example"
     Public g_telnetia As String = "http://www.softwarestore.example"
     ''' <summary>
-    ''' These are built once when the module initialises. Assigning g_solmefen or g_telnetia later
-    ''' does not change g_url or g_buy_url.
+    ''' These are built when the module initialises and again in InitVariables, once it has read
+    ''' g_solmefen and g_telnetia from the settings. A later assignment does not change them.
     ''' </summary>
     Public g_url As String = g_solmefen & "/"
     Public g_buy_url As String = g_telnetia & "/Shop/BuyIt.aspx"
@@ -56,6 +56,12 @@ Public Module Common
 Public Sub InitVariables()
         g_this_plugin_app_path = Application.StartupPath.ToString & "\PropertyRental\"
         g_app_path = Application.StartupPath.ToString & "\"
+        ' NoBrainerNet.exe.config may name other addresses; unset, the values above stay.
+        Dim settings As System.Collections.Specialized.NameValueCollection = System.Configuration.ConfigurationManager.AppSettings
+        If settings("g_solmefen") <> "" Then g_solmefen = settings("g_solmefen")
+        If settings("g_telnetia") <> "" Then g_telnetia = settings("g_telnetia")
+        g_url = g_solmefen & "/"
+        g_buy_url = g_telnetia & "/Shop/BuyIt.aspx"
     End Sub
 
 #Region "Init, Save, Load"
@@ -791,11 +797,11 @@ Public Sub InitVariables()
 
         If value Is Nothing Then Return Nothing
         value = value.Replace(vbLf, "")
-        value = value.Replace("<BR>", "")
+        value = value.Replace("<BR>", vbCr)
 
-        ' Line feeds and <BR> are removed first, so both CRLF and CR endings split on CR. For
-        ' example, Beach<BR>, CRLF, Park gives <LI>Beach</LI><LI>Park</LI>. Empty lines are
-        ' dropped, and only list items are returned, with no enclosing list tag.
+        ' Line feeds are removed and each <BR> (the templater's mark of a line end) becomes a CR,
+        ' so the text splits on CR. For example, Beach<BR>Park gives <LI>Beach</LI><LI>Park</LI>.
+        ' Empty lines are dropped, and only list items are returned, with no enclosing list tag.
         lines = Split(value, vbCr)
         For Each line In lines
             If line <> "" Then sb_poi.Append("<LI>" & line & "</LI>")
