@@ -78,15 +78,17 @@ Imports System.Windows.Forms
 		Dim status As CClient.STATUS_TYPES
 		' Status counts are taken with no wait after the loop, so they only include events
 		' delivered by then.
-		For Each server_de In m_server_stati
-			status = CType(server_de.Value, CClient.STATUS_TYPES)
-			If status = CClient.STATUS_TYPES.DISCONNECTED Then
-				server_before_disconnected += 1
-			End If
-			If status = CClient.STATUS_TYPES.CONNECTED Then
-				server_before_connected += 1
-			End If
-		Next
+		SyncLock m_server_stati
+			For Each server_de In m_server_stati
+				status = CType(server_de.Value, CClient.STATUS_TYPES)
+				If status = CClient.STATUS_TYPES.DISCONNECTED Then
+					server_before_disconnected += 1
+				End If
+				If status = CClient.STATUS_TYPES.CONNECTED Then
+					server_before_connected += 1
+				End If
+			Next
+		End SyncLock
 		For index = 1 To NUM_THREADS
 			Dim connection As New ClientConnection(SERVER, PORT)
 			connection.Connect()
@@ -96,15 +98,17 @@ Imports System.Windows.Forms
 			connection.Disconnect()
 			connection = Nothing
 		Next
-		For Each server_de In m_server_stati
-			status = CType(server_de.Value, CClient.STATUS_TYPES)
-			If status = CClient.STATUS_TYPES.DISCONNECTED Then
-				server_after_disconnected += 1
-			End If
-			If status = CClient.STATUS_TYPES.CONNECTED Then
-				server_after_connected += 1
-			End If
-		Next
+		SyncLock m_server_stati
+			For Each server_de In m_server_stati
+				status = CType(server_de.Value, CClient.STATUS_TYPES)
+				If status = CClient.STATUS_TYPES.DISCONNECTED Then
+					server_after_disconnected += 1
+				End If
+				If status = CClient.STATUS_TYPES.CONNECTED Then
+					server_after_connected += 1
+				End If
+			Next
+		End SyncLock
 		Console.WriteLine("Waiting...")
 		' Keeps the message loop running for NUM_THREADS * 4 = 40 timeout units before the assert.
 		Dim timeout As New CTimeOut(NUM_THREADS * 4)
