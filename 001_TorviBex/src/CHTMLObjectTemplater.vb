@@ -111,12 +111,12 @@ Public Class CHTMLObjectTemplater
     End Sub
 
     ''' <summary>
-    ''' Line feeds are dropped first, so "a" CR LF "b" gives "a&lt;BR&gt;b", and a lone line
-    ''' feed gives no break.
+    ''' Each line end (CR LF, or the lone LF that Mono's text boxes give) becomes a CR, and every CR
+    ''' a &lt;BR&gt;: "a" CR LF "b" and "a" LF "b" both give "a&lt;BR&gt;b".
     ''' </summary>
     Public Shared Function FormatHTML(ByVal html As String) As String
         If html Is Nothing Then Return Nothing
-        html = html.Replace(ChrW(10), "")
+        html = html.Replace(ChrW(13) & ChrW(10), ChrW(13)).Replace(ChrW(10), ChrW(13))
         html = html.Replace(ChrW(13), "<BR>")
         Return html
     End Function

@@ -21,10 +21,10 @@ Imports DBaseObject
     <Test()> Public Sub ObjectFillsItsTemplate()
         Dim unit As New CRecord
         unit.m_name = "<2> & up"
-        unit.m_description = "Sunny" & vbCrLf & "quiet"
+        unit.m_description = "Sunny" & vbCrLf & "quiet" & vbLf & "warm"
         Dim html As New TorviBex.CHTMLObjectTemplater("<h2>zzzNAMEzzz</h2><p>zzzDESCRIPTIONzzz</p>")
         html.SetObject(unit)
-        Assert.AreEqual("<h2>&lt;2&gt; &amp; up</h2><p>Sunny<BR>quiet</p>", html.GetHTML())
+        Assert.AreEqual("<h2>&lt;2&gt; &amp; up</h2><p>Sunny<BR>quiet<BR>warm</p>", html.GetHTML())
     End Sub
 
     ''' <summary>
