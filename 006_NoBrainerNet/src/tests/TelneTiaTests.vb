@@ -56,7 +56,7 @@ Imports NUnit.Framework
         Next
         IO.File.Copy(IO.Path.Combine(bin, "NoBrainerNet.exe"), IO.Path.Combine(m_folder, "NoBrainerNet.exe"))
         Dim config As String = IO.File.ReadAllText(IO.Path.Combine(bin, "NoBrainerNet.exe.config"))
-        IO.File.WriteAllText(IO.Path.Combine(m_folder, "NoBrainerNet.exe.config"), config.Replace("""g_telnetia"" value=""""", """g_telnetia"" value=""" & PropertyRental.Common.g_telnetia & """"))
+        IO.File.WriteAllText(IO.Path.Combine(m_folder, "NoBrainerNet.exe.config"), Text.RegularExpressions.Regex.Replace(config, """g_telnetia"" value=""[^""]*""", """g_telnetia"" value=""" & PropertyRental.Common.g_telnetia & """"))
         Dim upgrades As String = IO.Path.Combine(m_folder, "store/upgrades")
         IO.Directory.CreateDirectory(upgrades)
         IO.File.Copy(IO.Path.Combine(bin, "TelneTia.exe"), IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"))
