@@ -8,7 +8,7 @@ runner=$(ls ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.ex
 cd bin
 assemblies="CalleVo.dll CXML.dll ElriNia.dll DBaseObject.dll TorviBex.dll TaskIMDataTypes.dll InstallExtractor.exe PropertyRental.dll NoBrainerNet.exe"
 set +e
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" $assemblies --skipnontestassemblies --result=TestResult.xml
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" $assemblies --skipnontestassemblies --agents=1 --result=TestResult.xml
 status=$?
 set -e
 python3 - <<'PY'
