@@ -39,4 +39,32 @@ Imports CalleVo.RESULTS
         Assert.AreEqual("home", IO.File.ReadAllText(IO.Path.Combine(target, "index.html")))
         Assert.AreEqual("jpeg", IO.File.ReadAllText(IO.Path.Combine(target, "images", "1.jpg")))
     End Sub
+
+    ''' <summary>
+    ''' StatusForm shows its status line at once and keeps every detail appended after it.
+    ''' </summary>
+    <Test()> Public Sub StatusFormShowsTextAndDetails()
+        Dim status As frmStatusProgress = CommonLibrary.StatusForm("Loading...")
+        status.AppendDetails("Images Loaded.")
+        status.AppendDetails("Units Loaded.")
+        Assert.IsTrue(status.Visible)
+        Assert.AreEqual("Loading...", status.lblStatus.Text)
+        Assert.AreEqual(New Object() {"Images Loaded.", "Units Loaded."}, status.lstDetails.Items.Cast(Of Object)().ToArray())
+        status.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The help window is clipped to its background when it loads, shows its text, and a click on
+    ''' the text closes it.
+    ''' </summary>
+    <Test()> Public Sub HelpWindowIsClippedAndClosesOnAClick()
+        Dim help As New frmHelpWindow
+        help.SetHelpText("Add a location first.")
+        help.Show()
+        System.Windows.Forms.Application.DoEvents()
+        Assert.IsNotNull(help.Region)
+        Assert.AreEqual("Add a location first.", help.lblHelpText.Text)
+        GetType(System.Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(help.lblHelpText, New Object() {EventArgs.Empty})
+        Assert.IsTrue(help.IsDisposed)
+    End Sub
 End Class
