@@ -40,7 +40,8 @@ Public Class frmPropertyIncludes
         incl = lbIncludes.SelectedItem
         If Not incl Is Nothing Then
             g_property_includes.Remove(incl.id)
-            IncludesChanged()
+            ' Remove raises no changed event, so it is raised here for every list and the unsaved flag.
+            g_property_includes.Updated()
         End If
     End Sub
 End Class

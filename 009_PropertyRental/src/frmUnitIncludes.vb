@@ -40,7 +40,8 @@ Public Class frmUnitIncludes
         incl = lbIncludes.SelectedItem
         If Not incl Is Nothing Then
             g_unit_includes.Remove(incl.id)
-            IncludesChanged()
+            ' Remove raises no changed event, so it is raised here for every list and the unsaved flag.
+            g_unit_includes.Updated()
         End If
     End Sub
 End Class
