@@ -8,8 +8,8 @@ cd "$(dirname "$0")"
 top=$(pwd)
 port=${TELNETIA_PORT:-8090}
 folder=${TELNETIA_FOLDER:-$top/run/telnetia}
-mkdir -p "$folder"
 export NOBRAINER_BROWSER_LOG=${NOBRAINER_BROWSER_LOG:-$top/run/browser.log}
+mkdir -p "$folder" "$(dirname "$NOBRAINER_BROWSER_LOG")"
 export PATH="$top/stubs/browser:$PATH" MONO_IOMAP=all
 sed -i "s#key=\"g_telnetia\" value=\"[^\"]*\"#key=\"g_telnetia\" value=\"http://127.0.0.1:$port\"#; s#key=\"g_solmefen\" value=\"[^\"]*\"#key=\"g_solmefen\" value=\"http://127.0.0.1:$port\"#" bin/NoBrainerNet.exe.config
 mono bin/TelneTia.exe "$port" "$folder" &

@@ -21,6 +21,7 @@ Public Class CXML
 
 		' The raw text is kept even when parsing below fails.
 		m_xml_text = xml_text
+		m_data_hash_set_flag = False
 		Try
 			' With no resolver, no external DTDs or entities are fetched while loading.
 			m_xml.XmlResolver = Nothing

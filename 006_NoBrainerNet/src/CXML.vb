@@ -15,6 +15,7 @@ Public Class CXML
         Dim retval As RESULTS.result_struct
         retval.code = RESULTS.RESULT_CODES.SUCCESS
         m_xml_text = xml_text
+        m_data_hash_set_flag = False
         Try
             Call m_xml.LoadXml(xml_text)
             retval.code = RESULTS.RESULT_CODES.SUCCESS

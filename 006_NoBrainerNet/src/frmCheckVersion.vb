@@ -41,8 +41,8 @@ Public Class frmCheckVersion
                 frm.Start()
                 frm.ShowDialog()
             End If
-            Me.Close()
         End If
+        Me.Close()
     End Sub
     Private Function SendData(ByVal server_address As String, ByVal data As String, ByRef result As result_struct) As String
         Dim w As New System.Net.WebClient

@@ -43,6 +43,7 @@ namespace CXML
             result_struct result = default(result_struct);
             result.code = RESULT_CODES.RESULT_NORMAL;
             m_xml_text = xml_text;
+            m_data_hash_set_flag = false;
             try
             {
                 m_xml.LoadXml(xml_text);
@@ -394,8 +395,6 @@ namespace CXML
                 if (result.code != RESULT_CODES.RESULT_NORMAL)
                     return result;
             }
-            // The flag is never reset, so after the first XML2Hash call, a new reply passed here
-            // still reads the hash from the earlier reply.
             if (!m_data_hash_set_flag)
             {
                 result = XML2Hash(ref tmpHash, "MAIN");

@@ -29,9 +29,9 @@ Public Class CImageCollection
             ' the current m_id.
             ResizeAndSaveImage(filename, 320, 200, g_this_plugin_app_path & "data\" & CStr(m_id) & ".jpg", "")
 
-            ' Keeps the text after the last backslash. For example, "C:\pics\a.jpg" gives "a.jpg",
-            ' and a name without a backslash is kept whole.
-            Dim index As Integer = InStrRev(filename, "\")
+            ' Keeps the text after the last backslash or slash. For example, "C:\pics\a.jpg" gives
+            ' "a.jpg", and a name without either is kept whole.
+            Dim index As Integer = InStrRev(Replace(filename, "/", "\"), "\")
             m_name = Right(filename, Len(filename) - index)
             Updated()
             Return (m_id)

@@ -18,7 +18,9 @@ Public Class ctlProperty
         With dlgAddPic
             .Multiselect = True
             .Filter = "Image files (*.jpg;*.png;*.gif)|*.jpg;*.png;*.gif|All Files (*.*)|*.*"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
         End With
         Dim filenames() As String = dlgAddPic.FileNames
         Dim image_object As CImageCollection.CImage
@@ -188,7 +190,9 @@ Public Class ctlProperty
         With dlgAddPic
             .Multiselect = False
             .Filter = "Image files (*.jpg;*.png;*.gif)|*.jpg;*.png;*.gif|All Files (*.*)|*.*"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
         End With
         strFileName = dlgAddPic.FileName
         ' An empty file name ends the click before anything is added to g_images.

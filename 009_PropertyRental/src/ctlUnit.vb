@@ -33,8 +33,9 @@ Public Class ctlUnit
         With dlgAddPic
             .Multiselect = True
             .Filter = "Image files (*.jpg;*.png;*.gif)|*.jpg;*.png;*.gif|All Files (*.*)|*.*"
-            .ShowDialog()
-            ' When the dialog is cancelled FileNames is empty, and the loop adds nothing.
+            If .ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
             files = .FileNames
         End With
 

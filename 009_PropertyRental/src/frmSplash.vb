@@ -17,7 +17,7 @@ Public Class frmSplash
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
         g_exit_app = True
-        Application.Exit()
+        Common.EndTheProgram()
 
     End Sub
 
@@ -46,6 +46,6 @@ Public Class frmSplash
     End Sub
 
     Private Sub frmSplash_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
-        If Not m_dont_exit Then Application.Exit()
+        If Not m_dont_exit Then Common.EndTheProgram()
     End Sub
 End Class

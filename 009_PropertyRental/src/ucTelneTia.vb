@@ -281,5 +281,7 @@ Public Class ucTelneTia
 
 	Private Sub txtDescription_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDescription.TextChanged
 
+		CollectData()
+
 	End Sub
 End Class

@@ -122,7 +122,7 @@ Public Class TelneTiaServer
             File.AppendAllText(NamesFile, name & ControlChars.Tab & user & ControlChars.Lf)
         End SyncLock
         Directory.CreateDirectory(Path.Combine(m_folder, "sites", name))
-        Return "The website name " & name & " is yours."
+        Return "The website name is yours."
     End Function
 
     ' A file posted by WebClient.UploadFile, described by XML_DATA (Base64 of a NEW with USERNAME,

@@ -40,16 +40,27 @@ Imports NUnit.Framework
         Assert.AreEqual(0, PropertyRental.Common.g_common.seats)
     End Sub
 
-    <Test()> Public Sub ServerAwayGivesTheDemoMessage()
+    ''' <summary>The window as startupmain shows it, checking on its timer: the message, then it closes.</summary>
+    <Test()> Public Sub ServerAwayGivesTheDemoMessageAndGoesOn()
         m_server.Stop()
-        Assert.AreEqual("Error. Cannot connect to the NoBrainerServer. This version will now run as a demo version until it can connect.", CheckVersion())
+        Dim frm As New frmCheckVersion
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Assert.AreEqual("Error. Cannot connect to the NoBrainerServer. This version will now run as a demo version until it can connect.", PropertyRental.MessageBoxes.Answering(
+            Sub()
+                frm.Show()
+                Do While frm.Visible And waited.ElapsedMilliseconds < 10000
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                Loop
+            End Sub))
+        Assert.IsFalse(frm.Visible)
     End Sub
 
     ''' <summary>
-    ''' The whole program, run from its own copy pointed at the stand-in by its config file: a newer
-    ''' version held is downloaded and run, and the program ends.
+    ''' The whole program, run from its own copy in the test folder, pointed at the stand-in by its
+    ''' config file; standard error is kept.
     ''' </summary>
-    <Test()> Public Sub NewerVersionIsDownloadedAndRun()
+    Private Function StartProgram() As Process
         Dim bin As String = IO.Path.GetDirectoryName(GetType(MainForm).Assembly.Location)
         For Each file As String In IO.Directory.GetFiles(bin, "*.dll")
             IO.File.Copy(file, IO.Path.Combine(m_folder, IO.Path.GetFileName(file)))
@@ -57,20 +68,48 @@ Imports NUnit.Framework
         IO.File.Copy(IO.Path.Combine(bin, "NoBrainerNet.exe"), IO.Path.Combine(m_folder, "NoBrainerNet.exe"))
         Dim config As String = IO.File.ReadAllText(IO.Path.Combine(bin, "NoBrainerNet.exe.config"))
         IO.File.WriteAllText(IO.Path.Combine(m_folder, "NoBrainerNet.exe.config"), Text.RegularExpressions.Regex.Replace(config, """g_telnetia"" value=""[^""]*""", """g_telnetia"" value=""" & PropertyRental.Common.g_telnetia & """"))
-        Dim upgrades As String = IO.Path.Combine(m_folder, "store/upgrades")
-        IO.Directory.CreateDirectory(upgrades)
-        IO.File.Copy(IO.Path.Combine(bin, "TelneTia.exe"), IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"))
-        IO.File.WriteAllText(IO.Path.Combine(upgrades, "version.xml"), String.Format(VERSION_XML, 4))
         Dim start As New ProcessStartInfo("mono", """" & IO.Path.Combine(m_folder, "NoBrainerNet.exe") & """")
         start.WorkingDirectory = m_folder
         start.UseShellExecute = False
+        start.RedirectStandardError = True
         start.EnvironmentVariables("MONO_IOMAP") = "all"
-        Dim program As Process = Process.Start(start)
+        Return Process.Start(start)
+    End Function
+
+    ''' <summary>A newer version held is downloaded and run, and the program ends.</summary>
+    <Test()> Public Sub NewerVersionIsDownloadedAndRun()
+        Dim upgrades As String = IO.Path.Combine(m_folder, "store/upgrades")
+        IO.Directory.CreateDirectory(upgrades)
+        IO.File.Copy(GetType(TelneTia.TelneTiaServer).Assembly.Location, IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"))
+        IO.File.WriteAllText(IO.Path.Combine(upgrades, "version.xml"), String.Format(VERSION_XML, 4))
+        Dim program As Process = StartProgram()
         Dim ended As Boolean = program.WaitForExit(60000)
         If Not ended Then program.Kill()
         Assert.IsTrue(ended)
         Assert.AreEqual(0, program.ExitCode)
         FileAssert.AreEqual(IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"), IO.Path.Combine(m_folder, "UpgradeNoBrainer.exe"))
+    End Sub
+
+    ''' <summary>
+    ''' On a first run, "Exit Program" clicked on the splash as its user does (xdotool on the
+    ''' display) ends the program: no website-name window, no exception, exit code 0.
+    ''' </summary>
+    <Test()> Public Sub SplashExitEndsTheProgram()
+        IO.File.Delete(m_folder & "/PropertyRental/data/COMMON.data")
+        Dim program As Process = StartProgram()
+        Dim exit_button As String = Nothing
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do While exit_button Is Nothing And waited.ElapsedMilliseconds < 60000
+            Threading.Thread.Sleep(500)
+            Dim search As New ProcessStartInfo("xdotool", "search --onlyvisible --name ""^Exit Program$""") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            exit_button = Process.Start(search).StandardOutput.ReadLine()
+        Loop
+        Process.Start("xdotool", "mousemove --window " & exit_button & " 5 5 click 1").WaitForExit()
+        Dim ended As Boolean = program.WaitForExit(30000)
+        If Not ended Then program.Kill()
+        Assert.IsTrue(ended)
+        Assert.AreEqual(0, program.ExitCode)
+        Assert.AreEqual("", program.StandardError.ReadToEnd())
     End Sub
 
     <Test()> Public Sub ApartmentsAreHeldToTheSeatsPaidFor()

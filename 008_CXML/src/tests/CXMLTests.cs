@@ -52,5 +52,22 @@ namespace CXML
             Assert.AreEqual(name, back["NAME"]);
             Assert.AreEqual("3", back["SEATS"]);
         }
+
+        /// <summary>
+        /// A reader given a new reply reads that reply: an ERROR reply passed to CheckError after
+        /// an OK reply was read with XML2Hash gives its own code and text.
+        /// </summary>
+        [Test()]
+        public void CheckErrorReadsTheNewReply()
+        {
+            CXML reader = new CXML();
+            reader.SetXML(MXML.XML_TOP + "<REPLY><MAIN><ERROR_CODE>0</ERROR_CODE></MAIN></REPLY>");
+            Hashtable main = new Hashtable();
+            reader.XML2Hash(ref main, "MAIN");
+            result_struct error = reader.CheckError(MXML.XML_TOP + "<REPLY><MAIN><ERROR>No user Miller</ERROR><ERROR_CODE>"
+                + (int)RESULT_CODES.RESULT_CODE_WEBSERVICE_FAILED + "</ERROR_CODE></MAIN></REPLY>");
+            Assert.AreEqual(RESULT_CODES.RESULT_CODE_WEBSERVICE_FAILED, error.code);
+            Assert.AreEqual("No user Miller", error.details);
+        }
     }
 }

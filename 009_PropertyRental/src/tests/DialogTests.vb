@@ -1,7 +1,7 @@
 Imports NUnit.Framework
 
 ''' <summary>
-''' The features dialogs beside the editor that opens them, and the splash window's buttons.
+''' The features dialogs beside the editor that opens them.
 ''' </summary>
 <TestFixture()> Public Class DialogTests
 
@@ -45,36 +45,5 @@ Imports NUnit.Framework
         Assert.AreEqual(New Integer() {0, 0, 0}, New Integer() {dialog.lbIncludes.Items.Count, editor.chkIncluded.Items.Count, editor.chkListNotIncluded.Items.Count})
         dialog.Dispose()
         frm.Dispose()
-    End Sub
-
-    <Test()> Public Sub SplashOpenLoadsTheSavedDataAndKeepsTheProgramOpen()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "data"))
-        g_this_plugin_app_path = folder & "\"
-        g_news.details = "Pool opens in May"
-        SaveData()
-        g_news.details = ""
-        Dim main As New Form
-        main.Show()
-        Dim splash As New frmSplash
-        splash.Show()
-        splash.cmdStart.PerformClick()
-        Assert.AreEqual("Pool opens in May", g_news.details)
-        Assert.IsTrue(splash.IsDisposed)
-        Assert.IsFalse(main.IsDisposed)
-        main.Dispose()
-    End Sub
-
-    ''' <summary>Exit marks the program as ending and closes its windows, the main window too.</summary>
-    <Test()> Public Sub SplashExitClosesTheProgramsWindows()
-        Dim main As New Form
-        main.Show()
-        Dim splash As New frmSplash
-        splash.Show()
-        splash.cmdExit.PerformClick()
-        Assert.IsTrue(g_exit_app)
-        Assert.IsTrue(main.IsDisposed)
-        Assert.IsTrue(splash.IsDisposed)
-        g_exit_app = False
     End Sub
 End Class

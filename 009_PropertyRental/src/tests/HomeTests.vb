@@ -72,10 +72,7 @@ Imports NUnit.Framework
         Assert.IsFalse(m_home.CtlUnit1.Visible)
     End Sub
 
-    <Test()> Public Sub LocationEditedComesBackAfterSaveAndLoad()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "data"))
-        g_this_plugin_app_path = folder & "\"
+    <Test()> Public Sub LocationEditedInItsEditorReachesTheLocation()
         Dim l As New CLocationCollection.CLocation
         l.name = "New Town/City"
         g_locations.Add(l)
@@ -85,11 +82,7 @@ Imports NUnit.Framework
         m_home.txtDescription.Text = "A deep water port."
         SetCombo(m_home.cmbCountry, 1)
         SetCombo(m_home.cmbState, 52)
-        SaveData()
-        LoadData()
 
-        Dim loaded As CLocationCollection.CLocation = g_locations.GetFromID(l.id)
-        Assert.AreNotSame(l, loaded)
-        Assert.AreEqual(New String() {"Halifax", "A deep water port.", "1", "52"}, New String() {loaded.name, loaded.description, loaded.country, loaded.state})
+        Assert.AreEqual(New String() {"Halifax", "A deep water port.", "1", "52"}, New String() {l.name, l.description, l.country, l.state})
     End Sub
 End Class

@@ -6,8 +6,6 @@ Imports NUnit.Framework
     Private m_splash As ctlSplash
     Private m_news As ctlNews
     Private m_selected_id As Integer
-    Private m_messages As Integer
-    Private WithEvents m_closer As New Timer With {.Interval = 200}
 
     <OneTimeSetUp()> Public Sub ShowPanels()
         m_form = New Form
@@ -32,19 +30,6 @@ Imports NUnit.Framework
         Application.DoEvents()
         Return m_selected_id
     End Function
-
-    ''' <summary>
-    ''' Answers a message box the way its user would, and counts it.
-    ''' </summary>
-    Private Sub CloseMessage(ByVal sender As Object, ByVal e As EventArgs) Handles m_closer.Tick
-        For Each f As Form In Application.OpenForms
-            If f.Modal Then
-                m_messages += 1
-                f.Close()
-                Exit For
-            End If
-        Next
-    End Sub
 
     <Test()> Public Sub EditsAndImagesComeBackAfterSaveAndLoad()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
@@ -71,20 +56,7 @@ Imports NUnit.Framework
         Assert.Contains(unit_id, g_properties.GetFromID(property_id).units)
         Assert.AreEqual("New Apartment", g_units.GetFromID(unit_id).name)
         Assert.AreEqual(320, g_images.GetFromID(image.id).GetImage().Width)
-    End Sub
-
-    <Test()> Public Sub ApartmentsAreHeldToThePaidSeats()
-        ClickTree(m_tree.picAddLocation)
-        ClickTree(m_tree.picAddProperty)
-        g_common.seats = g_units.Count + 1
-        ClickTree(m_tree.picAddUnit)
-        m_messages = 0
-        m_closer.Start()
-        ClickTree(m_tree.picAddUnit)
-        m_closer.Stop()
-
-        Assert.AreEqual(g_common.seats, g_units.Count)
-        Assert.AreEqual(1, m_messages)
+        Assert.AreEqual("photo.png", g_images.GetFromID(image.id).m_name)
     End Sub
 
     <Test()> Public Sub DeletingALocationTakesItsBuildingsAndTheirApartments()

@@ -61,7 +61,7 @@ Imports NUnit.Framework
         Assert.AreEqual(CalleVo.RESULTS.RESULT_CODES.RESULT_CODE_WEBSERVICE_FAILED, files.SendFiles().code)
     End Sub
 
-    ''' <summary>Opens the TelneTia window on an apartment, ticks it for listing, presses Save.</summary>
+    ''' <summary>Opens the TelneTia window on an apartment, ticks it for listing, types its description, presses Save.</summary>
     Private Function PostListing() As String
         g_units.Clear()
         Dim unit As New CUnitCollection.CUnit
@@ -71,6 +71,7 @@ Imports NUnit.Framework
         Dim frm As New frmTelneTia
         frm.Show()
         CType(frm.panUnits.Controls(0), ucTelneTia).chkActive.Checked = True
+        CType(frm.panUnits.Controls(0), ucTelneTia).txtDescription.Text = "Pets OK."
         PostListing = MessageBoxes.Answering(AddressOf frm.cmdSave.PerformClick)
         frm.Dispose()
     End Function
@@ -79,6 +80,7 @@ Imports NUnit.Framework
         ChooseName("Lake")
         Assert.AreEqual("The data has been posted successfully to TelneTia.com", PostListing())
         StringAssert.Contains("Flat 1", IO.File.ReadAllText(IO.Path.Combine(m_store, "telnetia/Lake/APARTMENTS.xml")))
+        StringAssert.Contains("Pets OK.", IO.File.ReadAllText(IO.Path.Combine(m_store, "telnetia/Lake/APARTMENTS.xml")))
     End Sub
 
     <Test()> Public Sub ListingRefusedShowsTheServiceDetails()
