@@ -51,7 +51,7 @@ Public Class frmBuildSite
         m_server = New CSendFiles(g_telnetia & "/TelneTia/SendUnitData.aspx", g_common.title, "UPLOAD-CODE-PLACEHOLDER")
         AddHandler m_server.ProgressMade, AddressOf onProgressMade
 
-        Dim result As String
+        Dim result As RESULTS.result_struct
         Dim param_collection As Microsoft.VisualBasic.Collection
 
         Me.txtDetails.Text &= "Connecting..." & vbCrLf
@@ -86,10 +86,14 @@ Public Class frmBuildSite
         System.Windows.Forms.Application.DoEvents()
         System.Windows.Forms.Application.DoEvents()
 
-        m_server.SendFiles()
+        result = m_server.SendFiles()
 
         Me.txtDetails.Text &= vbCrLf & "Disconnecting..." & vbCrLf
-        Me.txtDetails.Text &= "DONE!" & vbCrLf
+        If result.code = RESULTS.RESULT_CODES.RES_OK Then
+            Me.txtDetails.Text &= "DONE!" & vbCrLf
+        Else
+            Me.txtDetails.Text &= "FAILED: " & result.details & vbCrLf
+        End If
         System.Windows.Forms.Application.DoEvents()
 
         Me.cmdDone.Enabled = True
@@ -182,7 +186,8 @@ Public Class CSendFiles
         Dim i As Integer
         Dim error_pos As Integer
 
-        ' If a file throws, it is skipped, no progress is raised for it, and the loop goes on.
+        ' If a file throws, it is skipped, no progress is raised for it, the result reports the
+        ' failure, and the loop goes on.
         For Each file As CSendFile In m_files
             Try
 
@@ -230,6 +235,8 @@ Public Class CSendFiles
                     RaiseEvent ProgressMade(CInt(file_num / m_files.Count * 1000))
                 End If
             Catch ex As Exception
+                ret_result.code = RESULTS.RESULT_CODES.RES_FAILURE_EXCEPTION
+                ret_result.details = ex.Message
             End Try
 
         Next

@@ -25,12 +25,13 @@ Module Module1
 
         ' Access type 1 connects directly, without a proxy.
         hInternet = InternetOpen("FTP Connection", 1, vbNullString, vbNullString, 0)
-        ' Service 1 on port 21 opens an FTP session on the standard FTP port.
-        hFtpSession = InternetConnect(hInternet, "www.myftpserver.com", 21, "myuser", "mypassword", 1, 0, 0)
+        ' Service 1 on port 21 opens an FTP session on the standard FTP port. The account comes from
+        ' the program's settings (ftp_download_user, ftp_download_password).
+        hFtpSession = InternetConnect(hInternet, "www.myftpserver.com", 21, System.Configuration.ConfigurationManager.AppSettings("ftp_download_user"), System.Configuration.ConfigurationManager.AppSettings("ftp_download_password"), 1, 0, 0)
 
-        ' Passing False lets the download overwrite an existing local file. A failed transfer
-        ' shows no message.
-        If (FtpGetFile(hFtpSession, "FTPFolder/MyFiles/MyFile.txt", "C:\Temp\MyFile.txt", False, 1, 0, 0)) = True Then
+        ' Passing False lets the download overwrite an existing local file; &H80 (FILE_ATTRIBUTE_NORMAL)
+        ' leaves it writable for the next download. A failed transfer shows no message.
+        If (FtpGetFile(hFtpSession, "FTPFolder/MyFiles/MyFile.txt", "C:\Temp\MyFile.txt", False, &H80, 0, 0)) = True Then
             MsgBox("Transfer succesfull!")
         End If
 
@@ -45,7 +46,8 @@ Module Module1
         Dim hInternet As Int32, hFtpSession As Int32
 
         hInternet = InternetOpen("FTP Connection", 1, vbNullString, vbNullString, 0)
-        hFtpSession = InternetConnect(hInternet, "ftp.fileserver.example", 21, "ftpuser", "PASSWORD_PLACEHOLDER", 1, 0, 0)
+        ' The account comes from the program's settings (ftp_upload_user, ftp_upload_password).
+        hFtpSession = InternetConnect(hInternet, "ftp.fileserver.example", 21, System.Configuration.ConfigurationManager.AppSettings("ftp_upload_user"), System.Configuration.ConfigurationManager.AppSettings("ftp_upload_password"), 1, 0, 0)
 
         ' Only success is reported; a failed upload ends without any message.
         If (FtpPutFile(hFtpSession, "C:\KMBridge4.png", "KMBridge4.png", 0, 0)) = True Then

@@ -644,8 +644,13 @@ Public Sub InitVariables()
         html_location_object_template.SetObject(g_locations.GetFromID(location_id))
         html_location_object_template.SetDataCallback(AddressOf CallbackPreLocation)
         ' This render runs the property and unit callbacks, which fill m_images_hash,
-        ' m_units_hash, m_first_image_hash and m_units_script. It must come before the script
-        ' replacement and the image loops below, because those only read the tables.
+        ' m_units_hash, m_first_image_hash and m_units_script, emptied here so they hold this
+        ' location alone. It must come before the script replacement and the image loops below,
+        ' because those only read the tables.
+        m_units_script.Length = 0
+        m_images_hash.Clear()
+        m_units_hash.Clear()
+        m_first_image_hash.Clear()
         str_main_template = html_location_object_template.GetHTML()
 
         ' The location markup replaces zzzDATAzzz in main.template. The remaining placeholders are

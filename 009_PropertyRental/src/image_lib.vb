@@ -19,7 +19,8 @@ Public Module image_lib
         Dim targetColor As Integer
 
         hdc = g.GetHdc
-        hbrush = CreateSolidBrush(Color.FromArgb(0, cr, cg, cb).ToArgb)
+        ' Given as 0x00BBGGRR, as GDI reads it.
+        hbrush = CreateSolidBrush(Color.FromArgb(0, cb, cg, cr).ToArgb)
         holdBrush = SelectObject(hdc, hbrush)
 
         pixelclrNow = CType(img, Bitmap).GetPixel(x, y)
@@ -87,14 +88,21 @@ Public Module image_lib
             Kill(new_filename)
         Catch ex As Exception
         End Try
-        ' GDI+ opens the file itself, past MONO_IOMAP, so the backslashes are made the system's separator.
-        bm_out.Save(new_filename.Replace("\"c, IO.Path.DirectorySeparatorChar), Drawing.Imaging.ImageFormat.Jpeg)
-
-        ' Release temporary objects.
-        bm_in.Dispose()
-        bm_in = Nothing
-        bm_in = Nothing
-        bm_out = Nothing
-        gr_out = Nothing
+        Try
+            ' GDI+ opens the file itself, past MONO_IOMAP, so the backslashes are made the system's separator.
+            bm_out.Save(new_filename.Replace("\"c, IO.Path.DirectorySeparatorChar), Drawing.Imaging.ImageFormat.Jpeg)
+        Finally
+            ' Release temporary objects, also when the save throws.
+            bm_in.Dispose()
+            gr_out.Dispose()
+            bm_out.Dispose()
+            sbrush.Dispose()
+            blackpen.Dispose()
+            sfont.Dispose()
+            bm_in = Nothing
+            bm_in = Nothing
+            bm_out = Nothing
+            gr_out = Nothing
+        End Try
     End Sub
 End Module

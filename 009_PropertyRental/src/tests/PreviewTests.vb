@@ -4,7 +4,7 @@
 ''' </summary>
 <NUnit.Framework.TestFixture()> Public Class PreviewTests
     Private m_folder As String
-    Private m_town, m_empty_town, m_free_apartment, m_photo As Integer
+    Private m_town, m_empty_town, m_free_apartment, m_photo, m_harbour, m_loft As Integer
 
     <NUnit.Framework.OneTimeSetUp()> Public Sub BuildSite()
         m_folder = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
@@ -45,7 +45,12 @@
         g_units.Add(free) : g_units.Add(hidden) : g_units.Add(closed)
         open_building.AddUnit(free.id) : open_building.AddUnit(hidden.id) : closed_building.AddUnit(closed.id)
 
+        Dim harbour As New CLocationCollection.CLocation : harbour.name = "Harbour" : g_locations.Add(harbour)
+        Dim pier As New CPropertyCollection.CProperty : pier.name = "Pier House" : g_properties.Add(pier) : harbour.AddProperty(pier.id)
+        Dim loft As New CUnitCollection.CUnit : loft.name = "Loft" : g_units.Add(loft) : pier.AddUnit(loft.id)
+
         m_town = town.id : m_empty_town = empty_town.id : m_photo = photo.id : m_free_apartment = free.id
+        m_harbour = harbour.id : m_loft = loft.id
         Common.GetHTML()
     End Sub
 
@@ -75,6 +80,12 @@
         Dim location As String = Page("location" & m_town & ".html")
         NUnit.Framework.StringAssert.Contains("id=""DETAILS" & m_free_apartment & """", location)
         NUnit.Framework.StringAssert.DoesNotContain("Apt 2", location)
+    End Sub
+
+    <NUnit.Framework.Test()> Public Sub LocationPageHidesOnlyItsOwnApartments()
+        Dim harbour As String = Page("location" & m_harbour & ".html")
+        NUnit.Framework.StringAssert.Contains("hideElement('DETAILS" & m_loft & "');", harbour)
+        NUnit.Framework.StringAssert.DoesNotContain("hideElement('DETAILS" & m_free_apartment & "');", harbour)
     End Sub
 
     <NUnit.Framework.Test()> Public Sub BuildingWithoutListedApartmentIsLeftOut()

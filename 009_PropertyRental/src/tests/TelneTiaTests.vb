@@ -87,6 +87,23 @@ Imports NUnit.Framework
         g_common.title = "Nobody"
         Assert.AreEqual("There was a network problem sending data to TelneTia.com. There is no user ""Nobody"".", PostListing())
     End Sub
+
+    ''' <summary>Build site as its user runs it, with the site host away: the window must not say DONE.</summary>
+    <Test()> Public Sub BuildSiteWithTheHostAwayShowsTheFailure()
+        IO.Directory.CreateDirectory(g_this_plugin_app_path & "data\images")
+        IO.Directory.CreateDirectory(g_this_plugin_app_path & "data\Includes")
+        IO.File.WriteAllText(g_this_plugin_app_path & "data\index.html", "<HTML></HTML>")
+        m_server.Stop()
+        Dim frm As New frmBuildSite
+        frm.Show()
+        Do While frm.tmrStart.Enabled
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        StringAssert.Contains("FAILED: ", frm.txtDetails.Text)
+        StringAssert.DoesNotContain("DONE!", frm.txtDetails.Text)
+        frm.Dispose()
+    End Sub
 End Class
 
 ''' <summary>
