@@ -23,7 +23,7 @@ End Module
 Public Module FileLib
 #Region "CopyFilesStructure Members"
     ' ----- copy files structures -------
-    <StructLayout(LayoutKind.Sequential, Pack:=1, CharSet:=CharSet.Auto)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> _
     Structure SHFILEOPSTRUCT
         ''' <summary>
         ''' Field order and types must match the Win32 SHFILEOPSTRUCT, since the structure is passed
@@ -85,6 +85,13 @@ Public Module FileLib
             ' On success nothing is assigned, so the caller gets a default result_struct.
             SaveDataFile.code = RESULTS.RESULT_CODES.RES_ERROR
             SaveDataFile.details = ex.ToString
+            ' Frees file number 1 for later saves. A close whose flush fails keeps the number, and
+            ' closing again frees it.
+            Try
+                FileClose(1)
+            Catch
+                FileClose(1)
+            End Try
         End Try
 
     End Function
@@ -135,6 +142,7 @@ Public Module FileLib
         Catch ex As System.Exception
             result.code = RESULTS.RESULT_CODES.RES_ERROR
             result.details = ex.ToString
+            FileClose(file)
         End Try
 
         result2 = result.details
@@ -165,7 +173,7 @@ Public Module FileLib
             FileGet(file, data)
             FileClose(file)
         Catch ex As System.Exception
-
+            FileClose(file)
         End Try
         Return data
 
@@ -189,6 +197,11 @@ Public Module FileLib
         Catch ex As System.Exception
             AppendBinFile.code = RESULTS.RESULT_CODES.RES_ERROR
             AppendBinFile.details = ex.ToString
+            Try
+                FileClose(1)
+            Catch
+                FileClose(1)
+            End Try
         End Try
 
 

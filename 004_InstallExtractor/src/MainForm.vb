@@ -62,6 +62,7 @@ Public Class MainForm
 			FileClose(1)
 
 		Catch ex As Exception
+			MsgBox("Cannot save " & filename & ": " & ex.Message)
 		End Try
 
 	End Sub
@@ -114,7 +115,7 @@ Public Class MainForm
 
 					x = "<?xml version=""1.0"" encoding=""UTF-8"" ?>" & vbCrLf
 					x = x & "<NEW><MAIN>" & vbCrLf
-					x = x & "<TITLE>" & bin_out & "</TITLE>" & vbCrLf
+					x = x & "<TITLE>" & System.Security.SecurityElement.Escape(bin_out) & "</TITLE>" & vbCrLf
 					x = x & "</MAIN></NEW>" & vbCrLf
 
 					' Relative path, resolved against the current working directory.

@@ -28,6 +28,17 @@ Imports CalleVo.RESULTS
     End Sub
 
     ''' <summary>
+    ''' A save whose writing fails (the disk is full) reports the error and leaves no file open, so
+    ''' the next save and append still work.
+    ''' </summary>
+    <Test()> Public Sub FailedSaveLeavesLaterSavesWorking()
+        Dim file As String = IO.Path.Combine(m_folder, "news.html")
+        Assert.AreEqual(RESULT_CODES.RES_ERROR, FileLib.SaveDataFile("/dev/full", "<p>").code)
+        Assert.AreEqual(RESULT_CODES.RES_OK, FileLib.SaveDataFile(file, "<p>").code)
+        Assert.AreEqual(RESULT_CODES.RES_OK, FileLib.AppendBinFile(file, "</p>").code)
+    End Sub
+
+    ''' <summary>
     ''' CopyFiles copies a folder with its subfolders into a place that does not exist yet.
     ''' </summary>
     <Test()> Public Sub CopyFilesCopiesATree()
