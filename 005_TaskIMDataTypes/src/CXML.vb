@@ -22,6 +22,7 @@ Public Class CXML
 		' The raw text is kept even when parsing below fails.
 		m_xml_text = xml_text
 		m_data_hash_set_flag = False
+		m_data_hash = New Hashtable
 		Try
 			' With no resolver, no external DTDs or entities are fetched while loading.
 			m_xml.XmlResolver = Nothing
@@ -40,8 +41,7 @@ Public Class CXML
 	End Function
 
 	''' <summary>
-	''' Only SetXML, GetXMLSingleArray and OldGetXMLArray update this status. GetXMLMultiArray
-	''' leaves it unchanged on error.
+	''' SetXML, GetXMLSingleArray, GetXMLMultiArray and OldGetXMLArray update this status.
 	''' </summary>
 	Public Function GetLastResult() As RESULTS.result_struct
 
@@ -51,8 +51,7 @@ Public Class CXML
 
 	''' <summary>
 	''' Maps each header name to its 1-based position as a string, e.g. {"ID","NAME"} gives ID="1",
-	''' NAME="2". The map is never cleared, so names from earlier calls stay. Passing Nothing leaves
-	''' the map as it was.
+	''' NAME="2". Each call replaces the map. Passing Nothing leaves the map as it was.
 	''' </summary>
 	Public Sub SetHeaders(ByVal headers() As Object)
 		Dim loop_var As Integer
@@ -69,6 +68,7 @@ Public Class CXML
 			header_list(header_loop) = headers(header_loop)
 		Next
 
+		m_header_hash.Clear()
 		' Positions start at 1 so that a missing name, which reads back as 0, means "not a
 		' header".
 		For loop_var = 1 To UBound(header_list) + 1
@@ -96,9 +96,8 @@ Public Class CXML
 		ReDim result(0)
 
 		Try
-			' Item(1) is the document's second child. It is the root only when a declaration or
-			' another node comes first. A missing root or MAIN throws and is caught below.
-			For Each xml_data In m_xml.ChildNodes.Item(1).ChildNodes
+			' A missing root or MAIN throws and is caught below.
+			For Each xml_data In m_xml.DocumentElement.ChildNodes
 				If xml_data.Name = "MAIN" Then
 					xml_main = xml_data
 					Exit For
@@ -158,9 +157,9 @@ Public Class CXML
 		Dim temp_col As Integer
 
 		Try
-			For temp_col = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-				If m_xml.ChildNodes.Item(1).ChildNodes.Item(temp_col).Name = "MAIN" Then
-					xml_main = m_xml.ChildNodes.Item(1).ChildNodes.Item(temp_col)
+			For temp_col = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+				If m_xml.DocumentElement.ChildNodes.Item(temp_col).Name = "MAIN" Then
+					xml_main = m_xml.DocumentElement.ChildNodes.Item(temp_col)
 					Exit For
 				End If
 			Next
@@ -203,6 +202,8 @@ Public Class CXML
 
 
 		Catch ex As Exception
+			m_error_code.code = RESULTS.RESULT_CODES.RES_XML_ERROR
+			m_error_code.details = ex.ToString
 			ReDim result(0, 0)
 		End Try
 
@@ -212,8 +213,8 @@ Public Class CXML
 
 	''' <summary>
 	''' Copies each child of the named top-level section into data_hash under the child's name. If
-	''' several sections match, the last one wins. A missing section or an exception still returns
-	''' RES_OK and leaves the hash untouched.
+	''' several sections match, the last one wins. A missing section returns RES_OK and leaves the
+	''' hash untouched; an exception returns RES_XML_ERROR.
 	''' </summary>
 	Public Function XML2Hash(ByRef data_hash As Hashtable, ByVal section As String) As RESULTS.result_struct
 		Dim loop_detail As Integer
@@ -229,9 +230,9 @@ Public Class CXML
 
 		Try
 
-			For loop_detail = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-				If m_xml.ChildNodes.Item(1).ChildNodes.Item(loop_detail).Name = section Then
-					xml_main = m_xml.ChildNodes.Item(1).ChildNodes.Item(loop_detail)
+			For loop_detail = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+				If m_xml.DocumentElement.ChildNodes.Item(loop_detail).Name = section Then
+					xml_main = m_xml.DocumentElement.ChildNodes.Item(loop_detail)
 					top_level_found = True
 				End If
 			Next
@@ -255,7 +256,8 @@ Public Class CXML
 			m_data_hash = data_hash
 			m_data_hash_set_flag = True
 		Catch ex As Exception
-			result.code = RESULTS.RESULT_CODES.RES_OK
+			result.code = RESULTS.RESULT_CODES.RES_XML_ERROR
+			result.details = ex.ToString
 			Return result
 		End Try
 
@@ -286,14 +288,14 @@ Public Class CXML
 			For loop_var = 0 To UBound(headers)
 				header_list(loop_var) = headers(loop_var)
 			Next
-			ReDim result(UBound(header_list), m_xml.ChildNodes.Item(1).ChildNodes.Count - 1)
+			ReDim result(UBound(header_list), m_xml.DocumentElement.ChildNodes.Count - 1)
 			For loop_var = 1 To UBound(header_list) + 1
 				header_hash(header_list(loop_var - 1)) = CStr(loop_var)
 			Next
 
-			For loop_detail = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-				If m_xml.ChildNodes.Item(1).ChildNodes.Item(loop_detail).Name = "MAIN" Then
-					xml_main = m_xml.ChildNodes.Item(1).ChildNodes.Item(loop_detail)
+			For loop_detail = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+				If m_xml.DocumentElement.ChildNodes.Item(loop_detail).Name = "MAIN" Then
+					xml_main = m_xml.DocumentElement.ChildNodes.Item(loop_detail)
 					Exit For
 				End If
 			Next
@@ -341,8 +343,7 @@ Public Class CXML
 
 
 	''' <summary>
-	''' m_data_hash is filled from MAIN only if no earlier XML2Hash call has set it. Otherwise
-	''' values come from that earlier hash, even after new input.
+	''' m_data_hash is filled from MAIN unless XML2Hash has already read it since the last SetXML.
 	''' </summary>
 	Public Function CheckError(Optional ByVal in_string As String = "") As RESULTS.result_struct
 		Dim result As RESULTS.result_struct
@@ -368,8 +369,9 @@ Public Class CXML
 		' A missing ERROR_CODE reads as 0, which is RES_OK. Non-numeric text throws here and is
 		' not caught.
 		result.code = m_data_hash("ERROR_CODE")
+		' ERROR text without an ERROR_CODE is still an error.
 		If result.details <> "" And result.code = RESULTS.RESULT_CODES.RES_OK Then
-			result.code = RESULTS.RESULT_CODES.RES_OK
+			result.code = RESULTS.RESULT_CODES.RES_ERROR
 		End If
 
 		CheckError = result
@@ -419,7 +421,7 @@ Public Class CXML
 
 		SetHeaders(headers)
 		return_value = GetXMLMultiArray(tag_name)
-		' Reports the status from SetXML, since GetXMLMultiArray does not set the last result.
+		' GetXMLMultiArray records a failure in the last result.
 		result = GetLastResult()
 
 		Return return_value
@@ -464,9 +466,9 @@ Public Class CXML
 		Try
 
 
-			For temp_col = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-				If m_xml.ChildNodes.Item(1).ChildNodes.Item(temp_col).Name = "MAIN" Then
-					xml_main = m_xml.ChildNodes.Item(1).ChildNodes.Item(temp_col)
+			For temp_col = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+				If m_xml.DocumentElement.ChildNodes.Item(temp_col).Name = "MAIN" Then
+					xml_main = m_xml.DocumentElement.ChildNodes.Item(temp_col)
 					Exit For
 				End If
 			Next

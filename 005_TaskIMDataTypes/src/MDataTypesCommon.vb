@@ -12,9 +12,10 @@ Public Module MDataTypesCommon
 
         result = my_xml.SetXML(in_xml)
         If result.code <> RESULTS.RESULT_CODES.RES_OK Then Return result
-        ' The code from XML2Hash is overwritten by ERROR_CODE from the reply. If that field is
-        ' missing, Val gives 0.
+        ' Once MAIN is read, the code is ERROR_CODE from the reply. If that field is missing, Val
+        ' gives 0.
         result = my_xml.XML2Hash(my_hash, "MAIN")
+        If result.code <> RESULTS.RESULT_CODES.RES_OK Then Return result
         result.code = Val(my_hash("ERROR_CODE"))
         result.details = CStr(my_hash("ERROR"))
 

@@ -291,17 +291,12 @@ Public Module MXML
         Dim main_node As XmlNode
         Dim my_result As New RESULTS.result_struct
 
-        ' This is outside the Try, so text that is not well-formed throws to the caller instead of
-        ' returning RES_XML_ERROR.
-        xml_doc.LoadXml(in_string)                                          'load the given string into the xml document
-
         num_nodes = 0
 
         Try
+            xml_doc.LoadXml(in_string)                                      'load the given string into the xml document
 
-            ' Item(0) is the declaration written by XML_TOP, so the root element is expected at
-            ' Item(1).
-            For Each reader In xml_doc.ChildNodes.Item(1).ChildNodes        'fill a hash array with data in account node
+            For Each reader In xml_doc.DocumentElement.ChildNodes        'fill a hash array with data in account node
                 If reader.Name = "MAIN" Then                                'the xml file is <COLLECT-RESP><MAIN>...</COLLECT-RESP let COLLECT-RESP be anything
                     main_node = reader
                     Exit For
@@ -346,6 +341,8 @@ Public Module MXML
         Dim temp_array(,) As Object
 
         my_result = my_xml.SetXML(in_string)
+        ' If SetXML fails, the caller gets Nothing.
+        If my_result.code <> RESULTS.RESULT_CODES.RES_OK Then Exit Function
         temp_array = my_xml.OldGetXMLArray(headers, section)
 
         Return temp_array
@@ -370,6 +367,7 @@ Public Module MXML
         If result.code <> RESULTS.RESULT_CODES.RES_OK Then Exit Function
         my_xml.SetHeaders(headers)
         temp_array = my_xml.GetXMLMultiArray(sub_tag)
+        result = my_xml.GetLastResult()
         If result.code <> RESULTS.RESULT_CODES.RES_OK Then Exit Function
 
         Return temp_array

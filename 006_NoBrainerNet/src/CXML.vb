@@ -16,6 +16,7 @@ Public Class CXML
         retval.code = RESULTS.RESULT_CODES.SUCCESS
         m_xml_text = xml_text
         m_data_hash_set_flag = False
+        m_data_hash = New Hashtable
         Try
             Call m_xml.LoadXml(xml_text)
             retval.code = RESULTS.RESULT_CODES.SUCCESS
@@ -42,6 +43,7 @@ Public Class CXML
             For index As Integer = 0 To UBound(m_headers)
                 headers_str(index) = CStr(headers(index))
             Next
+            m_header_hash.Clear()
             For index As Integer = 1 To UBound(headers_str) + 1
                 m_header_hash(headers_str(index - 1)) = CStr(index)
             Next
@@ -56,7 +58,7 @@ Public Class CXML
         Try
             Dim my_main_node As XmlNode
 
-            For Each my_node As XmlNode In m_xml.ChildNodes.Item(1).ChildNodes
+            For Each my_node As XmlNode In m_xml.DocumentElement.ChildNodes
                 If my_node.Name = "MAIN" Then
                     my_main_node = my_node
                     Exit For
@@ -105,9 +107,9 @@ Public Class CXML
             Dim row_ind As Integer
             Dim my_main_node As XmlElement
 
-            For col_ind = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-                If m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind).Name = "MAIN" Then
-                    my_main_node = m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind)
+            For col_ind = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+                If m_xml.DocumentElement.ChildNodes.Item(col_ind).Name = "MAIN" Then
+                    my_main_node = m_xml.DocumentElement.ChildNodes.Item(col_ind)
                     Exit For
                 End If
             Next
@@ -142,6 +144,8 @@ Public Class CXML
 
 
         Catch ex As Exception
+            m_error_code.code = RESULTS.RESULT_CODES.XML_ERROR
+            m_error_code.details = ex.ToString
             ReDim retval(0, 0)
         End Try
         Return retval
@@ -154,9 +158,9 @@ Public Class CXML
         Dim section_found As Boolean
         Try
             Dim my_section As XmlElement
-            For col_ind As Integer = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-                If m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind).Name = section Then
-                    my_section = m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind)
+            For col_ind As Integer = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+                If m_xml.DocumentElement.ChildNodes.Item(col_ind).Name = section Then
+                    my_section = m_xml.DocumentElement.ChildNodes.Item(col_ind)
 
                     If sub_section <> "" Then
                         For Each my_node As XmlElement In my_section.ChildNodes
@@ -191,6 +195,9 @@ Public Class CXML
             m_data_hash_set_flag = True
             Return retval
         Catch ex As Exception
+            retval.code = RESULTS.RESULT_CODES.XML_ERROR
+            retval.details = ex.ToString
+            Return retval
         End Try
         retval.code = RESULTS.RESULT_CODES.SUCCESS
 
@@ -210,14 +217,14 @@ Public Class CXML
             For index As Integer = 0 To UBound(headers)
                 headers_str(index) = headers(index)
             Next
-            ReDim retval(UBound(headers_str), m_xml.ChildNodes.Item(1).ChildNodes.Count - 1)
+            ReDim retval(UBound(headers_str), m_xml.DocumentElement.ChildNodes.Count - 1)
             For index As Integer = 1 To UBound(headers_str) + 1
                 header_hash(headers_str(index - 1)) = CStr(index)
             Next
 
-            For col_ind = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-                If m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind).Name = "MAIN" Then
-                    my_main_node = m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind)
+            For col_ind = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+                If m_xml.DocumentElement.ChildNodes.Item(col_ind).Name = "MAIN" Then
+                    my_main_node = m_xml.DocumentElement.ChildNodes.Item(col_ind)
                     Exit For
                 End If
             Next
@@ -279,7 +286,7 @@ Public Class CXML
         retval.code = m_data_hash("ERROR_CODE")
 
         If (retval.details <> "") And (retval.code = 0) Then
-            retval.code = RESULTS.RESULT_CODES.SUCCESS
+            retval.code = RESULTS.RESULT_CODES.FAILURE
         End If
 
         Return retval
@@ -333,9 +340,9 @@ Public Class CXML
         Try
             Dim my_main_node As XmlElement
 
-            For col_ind = 0 To m_xml.ChildNodes.Item(1).ChildNodes.Count - 1
-                If m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind).Name = "MAIN" Then
-                    my_main_node = m_xml.ChildNodes.Item(1).ChildNodes.Item(col_ind)
+            For col_ind = 0 To m_xml.DocumentElement.ChildNodes.Count - 1
+                If m_xml.DocumentElement.ChildNodes.Item(col_ind).Name = "MAIN" Then
+                    my_main_node = m_xml.DocumentElement.ChildNodes.Item(col_ind)
                     Exit For
                 End If
             Next

@@ -9,8 +9,8 @@ using Microsoft.VisualBasic.CompilerServices;
 namespace CXML
 {
     /// <summary>
-    /// Reads one XML reply at a time; SetXML replaces the loaded document, and the data hash,
-    /// header table and last result persist across calls until overwritten.
+    /// Reads one XML reply at a time; SetXML replaces the loaded document and drops the data hash
+    /// of the one before; the header table and last result persist across calls until overwritten.
     /// </summary>
     public class CXML
     {
@@ -44,6 +44,7 @@ namespace CXML
             result.code = RESULT_CODES.RESULT_NORMAL;
             m_xml_text = xml_text;
             m_data_hash_set_flag = false;
+            m_data_hash = new Hashtable();
             try
             {
                 m_xml.LoadXml(xml_text);
@@ -81,8 +82,8 @@ namespace CXML
             int ii;
             for (ii = 0; ii <= m_headers.GetUpperBound(0); ii++)
                 str_headers[ii] = Conversions.ToString(headers[ii]);
-            // Headers are only added or overwritten, never cleared, so names from an earlier call
-            // stay in the table and a duplicate name keeps its last position.
+            // A duplicate name keeps its last position.
+            m_header_hash.Clear();
             for (ii = 1; ii <= str_headers.GetUpperBound(0) + 1; ii++)
                 m_header_hash[str_headers[ii - 1]] = Conversions.ToString(ii);
         }
@@ -102,10 +103,8 @@ namespace CXML
             try
             {
                 // Find the main tag
-                foreach (XmlNode currentNode in ((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes)
+                foreach (XmlNode currentNode in m_xml.DocumentElement.ChildNodes)
                 {
-                    // Item(1) is the second top-level node, so the reply must begin with one node
-                    // (such as the XML declaration) ahead of the root element.
                     node = currentNode;
                     if (Operators.CompareString(node.Name, "MAIN", false) == 0)
                     {
@@ -173,11 +172,11 @@ namespace CXML
             try
             {
                 // Find the main tag
-                for (kk = 0; kk <= ((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Count - 1; kk++)
+                for (kk = 0; kk <= m_xml.DocumentElement.ChildNodes.Count - 1; kk++)
                 {
-                    if (Operators.CompareString(((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk).Name, "MAIN", false) == 0)
+                    if (Operators.CompareString(m_xml.DocumentElement.ChildNodes.Item(kk).Name, "MAIN", false) == 0)
                     {
-                        main_node = (XmlElement)((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk);
+                        main_node = (XmlElement)m_xml.DocumentElement.ChildNodes.Item(kk);
                         break;
                     }
                 }
@@ -197,8 +196,7 @@ namespace CXML
                 // Allocte the space required
                 if (((XmlNode)main_node).ChildNodes.Count > 0)
                 {
-                    // Sized by the header table, which may hold names from earlier SetHeaders
-                    // calls.
+                    // Sized by the header table of the last SetHeaders call.
                     result_array = new object[m_header_hash.Count - 1 + 1, ((XmlNode)main_node).ChildNodes.Count - 1 + 1];
                 }
                 else
@@ -224,8 +222,10 @@ namespace CXML
                 if (((XmlNode)main_node).ChildNodes.Count == 0)
                     result_array = new object[1, 1];
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                m_error_code.code = RESULT_CODES.RESULT_EXCEPTION;
+                m_error_code.details = ex.ToString();
                 result_array = new object[1, 1];
             }
             return result_array;
@@ -249,13 +249,13 @@ namespace CXML
             try
             {
                 // Find the main tag
-                for (kk = 0; kk <= ((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Count - 1; kk++)
+                for (kk = 0; kk <= m_xml.DocumentElement.ChildNodes.Count - 1; kk++)
                 {
                     // There is no break, so if the name occurs more than once the last match is
                     // used.
-                    if (Operators.CompareString(((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk).Name, section, false) == 0)
+                    if (Operators.CompareString(m_xml.DocumentElement.ChildNodes.Item(kk).Name, section, false) == 0)
                     {
-                        main_node = (XmlElement)((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk);
+                        main_node = (XmlElement)m_xml.DocumentElement.ChildNodes.Item(kk);
                         if (sub_section != "")
                             foreach (XmlNode sub_node in main_node.ChildNodes)
                                 if (sub_node.Name == sub_section) { main_node = (XmlElement)sub_node; break; }
@@ -285,11 +285,10 @@ namespace CXML
                 m_data_hash = data_hash;
                 m_data_hash_set_flag = true;
             }
-            catch (Exception)
+            catch (Exception ex)
             {
-                // Exceptions are reported as RESULT_NORMAL, so callers cannot tell them apart from
-                // success.
-                result.code = RESULT_CODES.RESULT_NORMAL;
+                result.code = RESULT_CODES.RESULT_EXCEPTION;
+                result.details = ex.ToString();
             }
             return result;
         }
@@ -318,15 +317,15 @@ namespace CXML
                     str_headers[kk] = headers[kk];
                 // Replaced below once MAIN is found; if headers is null this throws, and the catch
                 // returns a 1 by 1 array.
-                result_array = new object[Information.UBound(str_headers, 1) + 1, ((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Count - 1 + 1];
+                result_array = new object[Information.UBound(str_headers, 1) + 1, m_xml.DocumentElement.ChildNodes.Count - 1 + 1];
                 for (kk = 1; kk <= Information.UBound(str_headers, 1) + 1; kk++)
                     header_hash[str_headers[kk - 1]] = Conversions.ToString(kk);
                 // Find the main tag
-                for (kk = 0; kk <= ((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Count - 1; kk++)
+                for (kk = 0; kk <= m_xml.DocumentElement.ChildNodes.Count - 1; kk++)
                 {
-                    if (Operators.CompareString(((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk).Name, "MAIN", false) == 0)
+                    if (Operators.CompareString(m_xml.DocumentElement.ChildNodes.Item(kk).Name, "MAIN", false) == 0)
                     {
-                        main_node = (XmlElement)((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(kk);
+                        main_node = (XmlElement)m_xml.DocumentElement.ChildNodes.Item(kk);
                         break;
                     }
                 }
@@ -403,9 +402,9 @@ namespace CXML
             }
             result.details = Conversions.ToString(m_data_hash["ERROR"]);
             result.code = (RESULT_CODES)Conversions.ToInteger(m_data_hash["ERROR_CODE"]);
-            // Assigns the value it tests for, so the code is never changed.
+            // ERROR text without an ERROR_CODE is still an error.
             if (!(Operators.CompareString(result.details, "", false) == 0) & result.code == RESULT_CODES.RESULT_NORMAL)
-                result.code = RESULT_CODES.RESULT_NORMAL;
+                result.code = RESULT_CODES.RESULT_ERROR;
             return result;
         }
 
@@ -474,11 +473,11 @@ namespace CXML
             try
             {
                 // Find the main tag
-                for (ii = 0; ii <= ((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Count - 1; ii++)
+                for (ii = 0; ii <= m_xml.DocumentElement.ChildNodes.Count - 1; ii++)
                 {
-                    if (Operators.CompareString(((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(ii).Name, "MAIN", false) == 0)
+                    if (Operators.CompareString(m_xml.DocumentElement.ChildNodes.Item(ii).Name, "MAIN", false) == 0)
                     {
-                        main_node = (XmlElement)((XmlNode)m_xml).ChildNodes.Item(1).ChildNodes.Item(ii);
+                        main_node = (XmlElement)m_xml.DocumentElement.ChildNodes.Item(ii);
                         break;
                     }
                 }

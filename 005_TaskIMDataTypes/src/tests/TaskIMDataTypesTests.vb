@@ -1,5 +1,5 @@
 ''' <summary>
-''' The library's jobs not covered by TestCXML: MXML round trips, GetResult and a drag.
+''' The library's jobs not covered by TestCXML: MXML round trips, CXML replies, GetResult and a drag.
 ''' </summary>
 <TestFixture()> Public Class TaskIMDataTypesTests
     <Test()> Public Sub Array2XML_XML2Array()
@@ -19,6 +19,12 @@
         Assert.AreEqual(New Hashtable() {first, second}, back)
     End Sub
 
+    <Test()> Public Sub MXML_TextNotXML()
+        Dim back() As Hashtable
+        Assert.AreEqual(RESULTS.RESULT_CODES.RES_XML_ERROR, MXML.XML2HashArray("Service unavailable", back, "").code)
+        Assert.IsNull(MXML.XML2Array("<LIST><MAIN><ROW><ID>1</ID></ROW>", New String() {"ID"}, ""))
+    End Sub
+
     <Test()> Public Sub URLEncode_URLDecode()
         Dim text As String = "50% <off> & ""free"" 'now'" & vbCrLf & "[a|b]~"
         Dim encoded As String = MXML.URLEncode(text)
@@ -32,6 +38,31 @@
         failed.details = "no access"
         Dim back As RESULTS.result_struct = GetResult(MXML.AssembleXML("REPLY", MXML.BuildXML(GetResult(failed))))
         Assert.AreEqual(failed, back)
+    End Sub
+
+    ''' <summary>
+    ''' Errors a reply carries, or a section that cannot be read, are reported as failures.
+    ''' </summary>
+    <Test()> Public Sub CXML_ErrorsReported()
+        Dim reader As New CXML
+        Dim result As RESULTS.result_struct = reader.CheckError(MXML.AssembleXML("REPLY", "<ERROR>No such site</ERROR>"))
+        Assert.AreEqual(RESULTS.RESULT_CODES.RES_ERROR, result.code)
+        Assert.AreEqual("No such site", result.details)
+        Assert.AreEqual(RESULTS.RESULT_CODES.RES_ERROR, GetResult(MXML.AssembleXML("REPLY", "")).code)
+        reader.SetXML("Service unavailable")
+        Assert.AreEqual(RESULTS.RESULT_CODES.RES_XML_ERROR, reader.XML2Hash(New Hashtable, "MAIN").code)
+        Assert.AreEqual(RESULTS.RESULT_CODES.RES_OK, reader.CheckError(MXML.XML_TOP & "<REPLY><HEADER><USER>ann</USER></HEADER></REPLY>").code)
+    End Sub
+
+    ''' <summary>
+    ''' A reply without the XML declaration is read; a new header list replaces the old one.
+    ''' </summary>
+    <Test()> Public Sub CXML_ReplyWithoutDeclaration_NewHeaders()
+        Dim reader As New CXML
+        reader.SetXML("<REPLY><MAIN><ROWS><ROW><ID>1</ID><CITY>Oslo</CITY></ROW></ROWS></MAIN></REPLY>")
+        reader.SetHeaders(New Object() {"ID", "CITY"})
+        reader.SetHeaders(New Object() {"CITY"})
+        Assert.AreEqual(New Object(,) {{"Oslo"}}, reader.GetXMLMultiArray("ROWS"))
     End Sub
 
     <Test()> Public Sub DragStartedSuccessfulCompleted()

@@ -31,6 +31,8 @@ namespace CXML
             reader.SetHeaders(new object[] { "ID", "NAME" });
             Assert.AreEqual(new object[,] { { "1", "2" }, { "Smith & Sons", "Miller" } }, reader.GetXMLMultiArray("ROWS"));
             Assert.AreEqual(new object[] { "a'b", "c" }, reader.GetXMLSingleArray("NAMES"));
+            reader.SetHeaders(new object[] { "NAME" });
+            Assert.AreEqual(new object[,] { { "Smith & Sons", "Miller" } }, reader.GetXMLMultiArray("ROWS"));
         }
 
         /// <summary>
@@ -68,6 +70,46 @@ namespace CXML
                 + (int)RESULT_CODES.RESULT_CODE_WEBSERVICE_FAILED + "</ERROR_CODE></MAIN></REPLY>");
             Assert.AreEqual(RESULT_CODES.RESULT_CODE_WEBSERVICE_FAILED, error.code);
             Assert.AreEqual("No user Miller", error.details);
+            error = reader.CheckError(MXML.XML_TOP + "<REPLY><HEADER><USER>ann</USER></HEADER></REPLY>");
+            Assert.AreEqual(RESULT_CODES.RESULT_NORMAL, error.code);
+        }
+
+        /// <summary>
+        /// A reply with ERROR text but no ERROR_CODE is an error.
+        /// </summary>
+        [Test()]
+        public void ErrorTextWithoutCode()
+        {
+            result_struct error = new CXML().CheckError(MXML.XML_TOP + "<REPLY><MAIN><ERROR>No such site</ERROR></MAIN></REPLY>");
+            Assert.AreEqual(RESULT_CODES.RESULT_ERROR, error.code);
+            Assert.AreEqual("No such site", error.details);
+        }
+
+        /// <summary>
+        /// A well-formed reply without the XML declaration is read as one with it.
+        /// </summary>
+        [Test()]
+        public void ReplyWithoutDeclaration()
+        {
+            Hashtable back = new Hashtable();
+            Assert.AreEqual(RESULT_CODES.RESULT_NORMAL, MXML.XML2Hash("<REPLY><MAIN><SEATS>3</SEATS></MAIN></REPLY>", ref back, "MAIN").code);
+            Assert.AreEqual("3", back["SEATS"]);
+        }
+
+        /// <summary>
+        /// A section that cannot be read is reported, not passed off as success: XML2Hash after a
+        /// reply that is not XML, and a table asked of a reply without MAIN.
+        /// </summary>
+        [Test()]
+        public void FailuresReported()
+        {
+            CXML reader = new CXML();
+            reader.SetXML("Service unavailable");
+            Hashtable main = new Hashtable();
+            Assert.AreEqual(RESULT_CODES.RESULT_EXCEPTION, reader.XML2Hash(ref main, "MAIN").code);
+            result_struct result = default(result_struct);
+            reader.GetURLMultiDataArray(MXML.XML_TOP + "<REPLY><HEADER><USER>ann</USER></HEADER></REPLY>", new string[] { "ID" }, ref main, ref result, "ROWS");
+            Assert.AreEqual(RESULT_CODES.RESULT_EXCEPTION, result.code);
         }
     }
 }
