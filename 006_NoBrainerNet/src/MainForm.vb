@@ -24,10 +24,10 @@ Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' End stops the process at once, so MainForm_Closing never runs and unsaved changes are not
-    ''' saved.
+    ''' Saves unsaved changes as closing the window does, then ends the program.
     ''' </summary>
     Private Sub onEndProgram()
+        MainForm_Closing(Me, New System.ComponentModel.CancelEventArgs)
         End
     End Sub
 
@@ -94,6 +94,7 @@ Public Class MainForm
 
         Dim file As New frmBuildSite()
         file.ShowDialog()
+        file.Dispose()
 
         OpenWebBrowser(g_url)
 
@@ -131,6 +132,7 @@ Public Class MainForm
     Private Sub navTelneTia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles navTelneTia.Click
         Dim frm As New PropertyRental.frmTelneTia()
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub picBuyIt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picBuyIt.Click

@@ -9,6 +9,8 @@ Public Class frmAutoUpgrade
         If MWebClient.DownloadFile(PropertyRental.Common.g_telnetia + "/upgrades/UpgradeNoBrainer.exe", m_app_path + "UpgradeNoBrainer.exe") Then
             Shell(m_app_path & "UpgradeNoBrainer.exe", AppWinStyle.NormalFocus)
             End
+        Else
+            Me.Close()
         End If
 
     End Sub

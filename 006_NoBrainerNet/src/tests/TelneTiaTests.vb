@@ -90,6 +90,20 @@ Imports NUnit.Framework
         FileAssert.AreEqual(IO.Path.Combine(upgrades, "UpgradeNoBrainer.exe"), IO.Path.Combine(m_folder, "UpgradeNoBrainer.exe"))
     End Sub
 
+    ''' <summary>The upgrade's download failing (the server away) closes the download window.</summary>
+    <Test()> Public Sub FailedUpgradeDownloadClosesItsWindow()
+        m_server.Stop()
+        Dim frm As New frmAutoUpgrade
+        Dim watchdog As New System.Windows.Forms.Timer With {.Interval = 10000}
+        AddHandler watchdog.Tick, Sub() frm.Close()
+        watchdog.Start()
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        frm.Start()
+        frm.ShowDialog()
+        watchdog.Dispose()
+        Assert.Less(waited.ElapsedMilliseconds, 10000)
+    End Sub
+
     ''' <summary>
     ''' On a first run, "Exit Program" clicked on the splash as its user does (xdotool on the
     ''' display) ends the program: no website-name window, no exception, exit code 0.
@@ -97,19 +111,43 @@ Imports NUnit.Framework
     <Test()> Public Sub SplashExitEndsTheProgram()
         IO.File.Delete(m_folder & "/PropertyRental/data/COMMON.data")
         Dim program As Process = StartProgram()
-        Dim exit_button As String = Nothing
-        Dim waited As Stopwatch = Stopwatch.StartNew()
-        Do While exit_button Is Nothing And waited.ElapsedMilliseconds < 60000
-            Threading.Thread.Sleep(500)
-            Dim search As New ProcessStartInfo("xdotool", "search --onlyvisible --name ""^Exit Program$""") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            exit_button = Process.Start(search).StandardOutput.ReadLine()
-        Loop
-        Process.Start("xdotool", "mousemove --window " & exit_button & " 5 5 click 1").WaitForExit()
+        ClickWhenShown("^Exit Program$")
         Dim ended As Boolean = program.WaitForExit(30000)
         If Not ended Then program.Kill()
         Assert.IsTrue(ended)
         Assert.AreEqual(0, program.ExitCode)
         Assert.AreEqual("", program.StandardError.ReadToEnd())
+    End Sub
+
+    ''' <summary>
+    ''' On a first run over saved data, Open reads the feature lists again, which counts as a
+    ''' change; "Exit" on the website-name window then saves, as closing the window does, and ends.
+    ''' </summary>
+    <Test()> Public Sub WebsiteNameExitSavesTheChanges()
+        PropertyRental.Common.SaveData()
+        IO.File.Delete(m_folder & "/PropertyRental/data/COMMON.data")
+        Dim news As String = m_folder & "/PropertyRental/data/NEWS.data"
+        IO.File.SetLastWriteTimeUtc(news, New Date(2000, 1, 1))
+        Dim program As Process = StartProgram()
+        ClickWhenShown("^Open!$")
+        ClickWhenShown("^Exit$")
+        Dim ended As Boolean = program.WaitForExit(30000)
+        If Not ended Then program.Kill()
+        Assert.IsTrue(ended)
+        Assert.AreEqual(0, program.ExitCode)
+        Assert.Greater(IO.File.GetLastWriteTimeUtc(news), New Date(2000, 1, 1))
+    End Sub
+
+    ''' <summary>Clicks the first visible window whose name matches (a regex) once it shows, as its user does (xdotool).</summary>
+    Private Sub ClickWhenShown(ByVal name As String)
+        Dim window As String = Nothing
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do While window Is Nothing And waited.ElapsedMilliseconds < 60000
+            Threading.Thread.Sleep(500)
+            Dim search As New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & name & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            window = Process.Start(search).StandardOutput.ReadLine()
+        Loop
+        Process.Start("xdotool", "mousemove --window " & window & " 5 5 click 1").WaitForExit()
     End Sub
 
     <Test()> Public Sub ApartmentsAreHeldToTheSeatsPaidFor()
