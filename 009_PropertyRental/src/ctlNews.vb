@@ -7,11 +7,16 @@ Public Class ctlNews
     End Sub
 
     ''' <summary>
+    ''' True while DetailsChanged fills the box, so that filling it does not enable the page.
+    ''' </summary>
+    Dim m_setting_data As Boolean = False
+
+    ''' <summary>
     ''' Checking a box that is already checked raises no CheckedChanged, so the page status is set
     ''' only when typing starts on an unchecked page.
     ''' </summary>
     Private Sub txtDetails_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDetails.TextChanged
-        Me.chkPageActive.Checked = True
+        If Not m_setting_data Then Me.chkPageActive.Checked = True
         g_news.details = Me.txtDetails.Text
     End Sub
 
@@ -22,7 +27,9 @@ Public Class ctlNews
     End Sub
 
     Private Sub DetailsChanged()
+        m_setting_data = True
         Me.txtDetails.Text = g_news.details
+        m_setting_data = False
     End Sub
 
     Private Sub chkPageActive_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPageActive.CheckedChanged

@@ -4,7 +4,7 @@ Imports System.Reflection
 Public Class ctlSplash
     ''' <summary>
     ''' True while SetData fills the boxes, so their TextChanged handlers do not write half-loaded
-    ''' values back into g_splash.
+    ''' values back into g_splash, nor enable the page.
     ''' </summary>
     Dim m_setting_data As Boolean = False
 
@@ -148,24 +148,23 @@ Public Class ctlSplash
     End Sub
 
     Private Sub txtSlogan_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSlogan.TextChanged
-        ' This also runs when SetData changes the text, since only CollectData checks
-        ' m_setting_data. It then marks the page enabled through CheckedChanged.
-        Me.chkPageActive.Checked = True
+        ' Only typing marks the page enabled; text filled in by SetData leaves it as it is.
+        If Not m_setting_data Then Me.chkPageActive.Checked = True
         CollectData()
     End Sub
 
     Private Sub txtDetails_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDetails.TextChanged
-        Me.chkPageActive.Checked = True
+        If Not m_setting_data Then Me.chkPageActive.Checked = True
         CollectData()
     End Sub
 
     Private Sub txtWebAddress_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtWebAddress.TextChanged
-        Me.chkPageActive.Checked = True
+        If Not m_setting_data Then Me.chkPageActive.Checked = True
         CollectData()
     End Sub
 
     Private Sub txtEmail_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEmail.TextChanged
-        Me.chkPageActive.Checked = True
+        If Not m_setting_data Then Me.chkPageActive.Checked = True
         CollectData()
     End Sub
 End Class

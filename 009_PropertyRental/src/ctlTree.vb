@@ -272,7 +272,7 @@ Public Class ctlTree
 
     Private Sub picAddProperty_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picAddProperty.Click
 
-        ' Zero means no location has been selected since the panel loaded.
+        ' Zero means no location is selected: none since the panel loaded, or it was deleted.
         If m_location_id = 0 Then
             MsgBox("You must first select a Location")
             Exit Sub
@@ -328,12 +328,14 @@ Public Class ctlTree
                 ' Uses the ids stored by the last AfterSelect, so the parent to unlink is the
                 ' one that was selected.
                 g_locations.Remove(m_last_selected_id)
+                m_location_id = 0
 
             Case ITEM_TYPE.PROP
                 g_properties.Remove(m_last_selected_id)
 
                 Dim c As CLocationCollection.CLocation = g_locations.GetFromID(m_location_id)
                 c.RemoveProperty(m_last_selected_id)
+                m_property_id = 0
 
             Case ITEM_TYPE.UNIT
                 g_units.Remove(m_last_selected_id)

@@ -75,10 +75,14 @@ Public Class frmChooseWebsite
         Dim comm As New CComm
         Dim params As New Hashtable
         params("WEBSITE_NAME") = Me.txtWebSiteName.Text
-        ret = comm.SendData(g_telnetia & "/TelneTia/GetInstall.aspx?USERNAME=" & txtWebSiteName.Text, params, "")
-        ' Case-sensitive: the reply counts as a refusal only when "Choose" appears past its tenth
-        ' character, so an empty reply or any other reply is treated as acceptance.
-        If InStr(ret, "Choose", CompareMethod.Binary) > 10 Then
+        ' A request that fails after its retries leaves ret empty.
+        Try
+            ret = comm.SendData(g_telnetia & "/TelneTia/GetInstall.aspx?USERNAME=" & Uri.EscapeDataString(txtWebSiteName.Text), params, "")
+        Catch ex As Exception
+        End Try
+        ' Case-sensitive: an empty reply, or one with "Choose" anywhere in it, is a refusal; any
+        ' other reply is an acceptance.
+        If ret = "" Or InStr(ret, "Choose", CompareMethod.Binary) > 0 Then
             MsgBox("Invalid name, Please choose a different one.")
             txtWebSiteName.Enabled = True
             cmdSetName.Enabled = True

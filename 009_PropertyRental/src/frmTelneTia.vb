@@ -62,7 +62,7 @@ Public Class frmTelneTia
         ' send returns Nothing, which also lands here.
         If InStr(results, "ERROR") > 0 Or InStr(results, "SUCCESS") < 1 Then
             MXML.XML2Hash(results, messages, "MAIN", "")
-            MsgBox("There was a network problem sending data to TelneTia.com. " + messages("ERROR_DETAILS"))
+            MsgBox("There was a network problem sending data to TelneTia.com. " + messages("ERROR_DETAILS") + result.details)
         Else
             MsgBox("The data has been posted successfully to TelneTia.com")
         End If
@@ -87,7 +87,7 @@ Public Class frmTelneTia
             response = System.Text.Encoding.Default.GetString(b_response)
         Catch ex As Exception
             result.code = CalleVo.RESULTS.RESULT_CODES.RES_ERR_SEND
-            result.details = ex.ToString
+            result.details = ex.Message
         End Try
 
         Return response

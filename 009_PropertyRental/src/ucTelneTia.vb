@@ -275,6 +275,9 @@ Public Class ucTelneTia
 
 
 		End With
+		fnt.Dispose()
+		fore.Dispose()
+		back.Dispose()
 
 	End Sub
 

@@ -72,6 +72,30 @@ Imports NUnit.Framework
         Assert.IsFalse(m_home.CtlUnit1.Visible)
     End Sub
 
+    ''' <summary>
+    ''' Selects an item, deletes it answering Yes, then clicks an add button; returns what add says.
+    ''' </summary>
+    Private Function AddAfterDeleting(ByVal id As Integer, ByVal add As PictureBox) As String
+        Dim click As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        SelectInTree(id)
+        m_answer.Start()
+        click.Invoke(m_home.CtlTree1.picDelete, New Object() {EventArgs.Empty})
+        m_answer.Stop()
+        Return MessageBoxes.Answering(Sub() click.Invoke(add, New Object() {EventArgs.Empty}))
+    End Function
+
+    <Test()> Public Sub AddingUnderADeletedItemAsksForASelection()
+        Dim l As New CLocationCollection.CLocation
+        g_locations.Add(l)
+        Dim p As New CPropertyCollection.CProperty
+        g_properties.Add(p)
+        l.AddProperty(p.id)
+        g_common.seats = g_units.Count + 1
+
+        Assert.AreEqual("You must first select a property", AddAfterDeleting(p.id, m_home.CtlTree1.picAddUnit))
+        Assert.AreEqual("You must first select a Location", AddAfterDeleting(l.id, m_home.CtlTree1.picAddProperty))
+    End Sub
+
     <Test()> Public Sub LocationEditedInItsEditorReachesTheLocation()
         Dim l As New CLocationCollection.CLocation
         l.name = "New Town/City"

@@ -59,6 +59,20 @@ Imports NUnit.Framework
         Assert.AreEqual("photo.png", g_images.GetFromID(image.id).m_name)
     End Sub
 
+    <Test()> Public Sub LoadedTextLeavesADisabledPageDisabled()
+        m_splash.chkPageActive.Checked = False
+        m_news.chkPageActive.Checked = False
+        g_splash.details = "Flats by the sea"
+        g_splash.Updated()
+        g_news.details = "Open day in May"
+        g_news.Updated()
+
+        Assert.AreEqual("Flats by the sea", m_splash.txtDetails.Text)
+        Assert.AreEqual("Open day in May", m_news.txtDetails.Text)
+        Assert.AreEqual("FALSE", g_common.GetDataHash()("SPLASH_ENABLED"))
+        Assert.AreEqual("FALSE", g_common.GetDataHash()("NEWS_ENABLED"))
+    End Sub
+
     <Test()> Public Sub DeletingALocationTakesItsBuildingsAndTheirApartments()
         Dim location_id As Integer = ClickTree(m_tree.picAddLocation)
         Dim property_id As Integer = ClickTree(m_tree.picAddProperty)

@@ -45,6 +45,19 @@ Imports NUnit.Framework
         Assert.AreEqual("", g_common.title)
     End Sub
 
+    ''' <summary>An empty reply (a listener in front of the stand-in), then no server at all.</summary>
+    <Test()> Public Sub NoNameIsTakenWithoutAnAnswer()
+        Dim empty As New Net.HttpListener
+        empty.Prefixes.Add(g_telnetia & "/TelneTia/")
+        empty.Start()
+        empty.BeginGetContext(Sub(r) empty.EndGetContext(r).Response.Close(), Nothing)
+        Assert.AreEqual("Invalid name, Please choose a different one.", ChooseName("Miller"))
+        empty.Stop()
+        m_server.Stop()
+        Assert.AreEqual("Invalid name, Please choose a different one.", ChooseName("Miller"))
+        Assert.IsFalse(IO.File.Exists(g_this_plugin_app_path & "data\COMMON.data"))
+    End Sub
+
     <Test()> Public Sub UploadedFileReachesTheSite()
         ChooseName("Jones")
         IO.File.WriteAllText(g_this_plugin_app_path & "data\index.html", "<HTML>Jones Rentals</HTML>")
