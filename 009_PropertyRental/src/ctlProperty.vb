@@ -70,17 +70,17 @@ Public Class ctlProperty
 
     ''' <summary>
     ''' Both lists are rebuilt from the same g_property_includes, so every include appears in both.
-    ''' Rebuilding drops the current check marks; only SetData sets them again from m_property.
+    ''' Each item is checked again as m_property has it, so the next CollectData keeps its features.
     ''' </summary>
     Private Sub IncludesChanged()
         chkIncluded.Items.Clear()
         Dim include As CPropertyIncludesCollection.CPropertyInclude
         For Each include In g_property_includes
-            chkIncluded.Items.Add(include)
+            chkIncluded.Items.Add(include, Not m_property Is Nothing AndAlso m_property.CheckIncluded(include.id))
         Next
         chkListNotIncluded.Items.Clear()
         For Each include In g_property_includes
-            chkListNotIncluded.Items.Add(include)
+            chkListNotIncluded.Items.Add(include, Not m_property Is Nothing AndAlso m_property.CheckNotIncluded(include.id))
         Next
     End Sub
 
@@ -183,6 +183,16 @@ Public Class ctlProperty
 
     Private Sub chkListNotIncluded_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkListNotIncluded.SelectedValueChanged
         CollectData()
+    End Sub
+
+    ''' <summary>
+    ''' A check toggled by click or keyboard, selected item or not. ItemCheck comes before the new
+    ''' state is in CheckedItems, so the data is collected once it is.
+    ''' </summary>
+    Private Sub chkIncluded_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles chkIncluded.ItemCheck, chkListNotIncluded.ItemCheck
+        If Not m_setting_data Then
+            BeginInvoke(New MethodInvoker(AddressOf CollectData))
+        End If
     End Sub
 
     Private Sub cmdSetMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetMap.Click

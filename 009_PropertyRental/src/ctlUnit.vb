@@ -100,7 +100,7 @@ Public Class ctlUnit
 
     ''' <summary>
     ''' Both lists are rebuilt from the full set of includes, so they always hold the same items.
-    ''' Rebuilding loses the check marks until SetData runs again.
+    ''' Each item is checked again as the unit has it, so the next CollectData keeps its includes.
     ''' </summary>
     Private Sub IncludesChanged()
         'Check if the included/not included list to ensure the same items appear
@@ -112,7 +112,7 @@ Public Class ctlUnit
 
         ' Put back are the included items
         For Each item In g_unit_includes
-            chkIncluded.Items.Add(item)
+            chkIncluded.Items.Add(item, Not m_unit Is Nothing AndAlso m_unit.CheckIncluded(item.id))
         Next
 
         'Clear the not included list
@@ -121,7 +121,7 @@ Public Class ctlUnit
         'Put back in the not included items
         For Each item In g_unit_includes
             ' Put item into the obverse list
-            chkListNotIncluded.Items.Add(item)
+            chkListNotIncluded.Items.Add(item, Not m_unit Is Nothing AndAlso m_unit.CheckNotIncluded(item.id))
         Next
 
     End Sub
@@ -243,6 +243,7 @@ Public Class ctlUnit
     ''' values.
     ''' </summary>
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTitle.TextChanged
+        If m_unit Is Nothing Then Exit Sub
         CollectData()
         m_unit.Updated()
     End Sub
@@ -278,6 +279,14 @@ Public Class ctlUnit
 
     Private Sub chkListNotIncluded_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkListNotIncluded.SelectedValueChanged
         CollectData()
+    End Sub
+
+    ''' <summary>
+    ''' A check toggled by click or keyboard, selected item or not. ItemCheck comes before the new
+    ''' state is in CheckedItems, so the data is collected once it is.
+    ''' </summary>
+    Private Sub chkIncluded_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles chkIncluded.ItemCheck, chkListNotIncluded.ItemCheck
+        If Not m_setting_data Then BeginInvoke(New MethodInvoker(AddressOf CollectData))
     End Sub
 
     Private Sub imgSpellCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgSpellCheck.Click

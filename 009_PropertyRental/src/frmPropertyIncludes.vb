@@ -15,6 +15,10 @@ Public Class frmPropertyIncludes
         IncludesChanged()
     End Sub
 
+    Private Sub frmPropertyIncludes_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler g_property_includes.changed, AddressOf IncludesChanged
+    End Sub
+
     Private Sub IncludesChanged()
         lbIncludes.Items.Clear()
         For Each item As CPropertyIncludesCollection.CPropertyInclude In g_property_includes

@@ -15,6 +15,10 @@ Public Class frmUnitIncludes
         IncludesChanged()
     End Sub
 
+    Private Sub frmUnitIncludes_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler g_unit_includes.changed, AddressOf IncludesChanged
+    End Sub
+
     Private Sub IncludesChanged()
         lbIncludes.Items.Clear()
         For Each item As CUnitIncludesCollection.CUnitInclude In g_unit_includes
