@@ -90,7 +90,8 @@ Public Class CClient
     End Sub
 
     Public Sub Connect(Optional ByVal address As String = "", Optional ByVal port As Integer = 0)
-        m_connection_status = STATUS_TYPES.CONNECTING
+        ' A try of AttemptReconnect stays RECONNECTING, so its loop counts the failed tries.
+        If m_connection_status <> STATUS_TYPES.RECONNECTING Then m_connection_status = STATUS_TYPES.CONNECTING
         RaiseEvent ConnectionStatusChanged(m_client_id, m_connection_status)
 
         If address <> "" Then m_address = address
@@ -117,7 +118,7 @@ Public Class CClient
             RaiseEvent ConnectionStatusChanged(m_client_id, m_connection_status)
         Catch ex As Exception
             RaiseEvent ErrorEvent(m_client_id, ex.ToString)
-            AttemptReconnect()
+            If m_connection_status <> STATUS_TYPES.RECONNECTING Then AttemptReconnect()
             Exit Sub
         End Try
     End Sub
@@ -127,6 +128,9 @@ Public Class CClient
     End Sub
 
     Public Sub Disconnect()
+        ' Set before the close, so the pending read that the close ends does not reconnect.
+        m_connection_status = STATUS_TYPES.DISCONNECTED
+        RaiseEvent ConnectionStatusChanged(m_client_id, m_connection_status)
         m_client.Close()
         m_client = Nothing
     End Sub
@@ -158,26 +162,27 @@ Public Class CClient
         Dim packages As Collection = Nothing
 
         Try
-            If m_connection_status = STATUS_TYPES.CONNECTED Then
-                length_read = m_client.GetStream.EndRead(ar)
-
-                If length_read < 1 Then
-                    Disconnected()
-                    Exit Sub
-                End If
-
-                data_in = BuildString(m_new_data, 0, length_read)
-                m_assemble_data.Append(data_in)
-                data_in = m_assemble_data.ToString
-
-                m_assemble_data.Length = 0
-                packages = ExtractPackages(data_in)
-
-                If data_in <> "" Then m_assemble_data.Append(data_in)
-            Else
+            If m_connection_status = STATUS_TYPES.DISCONNECTED Then Exit Sub
+            ' Data that comes while Connect is still under way proves the connection; it is read too.
+            If m_connection_status <> STATUS_TYPES.CONNECTED Then
                 m_connection_status = STATUS_TYPES.CONNECTED
                 RaiseEvent ConnectionStatusChanged(m_client_id, m_connection_status)
             End If
+            length_read = m_client.GetStream.EndRead(ar)
+
+            If length_read < 1 Then
+                Disconnected()
+                Exit Sub
+            End If
+
+            data_in = BuildString(m_new_data, 0, length_read)
+            m_assemble_data.Append(data_in)
+            data_in = m_assemble_data.ToString
+
+            m_assemble_data.Length = 0
+            packages = ExtractPackages(data_in)
+
+            If data_in <> "" Then m_assemble_data.Append(data_in)
 
             SyncLock m_client.GetStream()
                 m_client.GetStream.BeginRead(m_new_data, 0, 64000, AddressOf DoRead, Nothing)
@@ -271,9 +276,13 @@ Public Class CClient
             use_comm_id = m_comm_id
         End SyncLock
 
+        ' CPackage decompresses what it is given, as for a package read from the stream.
+        data = CommonComm.CompressString(data)
         Dim package As New CPackage(use_comm_id, data)
-        data = CommonComm.CompressString(data) & ":" & m_comm_id & ":::"
-        m_transmissions(m_comm_id) = package
+        data = data & ":" & use_comm_id & ":::"
+        SyncLock m_transmissions
+            m_transmissions(use_comm_id) = package
+        End SyncLock
 
         SendData(data)
 
@@ -288,7 +297,8 @@ Public Class CClient
 
         Catch ex As Exception
             RaiseEvent ErrorEvent(m_client_id, ex.ToString)
-            AttemptReconnect()
+            ' A client made by CServer has no address to reconnect to; Disconnected reports it gone.
+            Disconnected()
         End Try
 
     End Sub

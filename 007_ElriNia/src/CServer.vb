@@ -129,7 +129,7 @@ Public Class CServer
         End If
         Try
             Dim host As System.Net.IPHostEntry
-            host = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName)
+            host = System.Net.Dns.GetHostByName(m_address)
             m_tcp_listener = New System.Net.Sockets.TcpListener(CType(host.AddressList.GetValue(0), System.Net.IPAddress), m_port)
             m_tcp_listener.Start()
             ' Cleared here so that a server stopped earlier can listen again.

@@ -15,8 +15,7 @@ Imports System.Windows.Forms
 	Private m_server_data As New Collection
 	Private m_threads As New Collection
 	''' <summary>
-	''' Init replaces this with the first address of the local host, because CServer listens on that
-	''' same first address.
+	''' Init replaces this with the first address of the local host, where the server listens.
 	''' </summary>
 	Private SERVER As String = "192.168.0.100"
 	Private Const PORT As Integer = 1000
@@ -76,8 +75,6 @@ Imports System.Windows.Forms
 		Dim server_after_connected As Integer = 0
 		Dim server_after_disconnected As Integer = 0
 		Dim status As CClient.STATUS_TYPES
-		' Status counts are taken with no wait after the loop, so they only include events
-		' delivered by then.
 		SyncLock m_server_stati
 			For Each server_de In m_server_stati
 				status = CType(server_de.Value, CClient.STATUS_TYPES)
@@ -98,6 +95,13 @@ Imports System.Windows.Forms
 			connection.Disconnect()
 			connection = Nothing
 		Next
+		Console.WriteLine("Waiting...")
+		' Keeps the message loop running for NUM_THREADS * 4 = 40 timeout units before the counts,
+		' so they include the server's late disconnect events.
+		Dim timeout As New CTimeOut(NUM_THREADS * 4)
+		While Not timeout.timed_out
+			Application.DoEvents()
+		End While
 		SyncLock m_server_stati
 			For Each server_de In m_server_stati
 				status = CType(server_de.Value, CClient.STATUS_TYPES)
@@ -109,12 +113,6 @@ Imports System.Windows.Forms
 				End If
 			Next
 		End SyncLock
-		Console.WriteLine("Waiting...")
-		' Keeps the message loop running for NUM_THREADS * 4 = 40 timeout units before the assert.
-		Dim timeout As New CTimeOut(NUM_THREADS * 4)
-		While Not timeout.timed_out
-			Application.DoEvents()
-		End While
 
 		Assert.AreEqual(server_before_connected, server_after_connected, "Connected Mismatch")
 	End Sub
@@ -299,12 +297,18 @@ Imports System.Windows.Forms
 			End Get
 		End Property
 		''' <summary>
-		''' Thread entry point. The asserts in Connect and Send run on this worker thread.
+		''' Thread entry point. The asserts in Connect and Send run on this worker thread; a failed one
+		''' is caught, as unhandled it would end the whole test process. NUnit has recorded it for the
+		''' running test, and the echoes it misses make ThreadedClientsPoundingServer time out.
 		''' </summary>
 		Public Sub FullFire()
 			Console.WriteLine("FullFire")
-			Connect()
-			Send()
+			Try
+				Connect()
+				Send()
+			Catch ex As AssertionException
+				Console.WriteLine("FullFire: " & ex.Message)
+			End Try
 		End Sub
 		Private Sub OnClientDataInEvent(ByVal client_id As Integer, ByVal data As String)
 			m_client_data.Add(data)

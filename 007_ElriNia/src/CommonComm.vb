@@ -233,8 +233,8 @@ Public Module CommonComm
             Dim outputComp As New C1ZStreamWriter(outputStream)
             Dim outputWriter As New IO.StreamWriter(outputComp)
             outputWriter.Write(str)
-            ' Flush moves the buffered text into the zip stream before the buffer is read.
-            outputWriter.Flush()
+            ' Close moves the buffered text into the zip stream and finishes it before the buffer is read.
+            outputWriter.Close()
             CompressString = System.Convert.ToBase64String(outputStream.ToArray)
         Catch exp As Exception
 
@@ -254,7 +254,7 @@ Public Module CommonComm
             Dim outputComp As New C1ZStreamWriter(outputStream)
             Dim outputWriter As New IO.StreamWriter(outputComp)
             outputWriter.Write(System.Text.Encoding.Default.GetString(byte_data))
-            outputWriter.Flush()
+            outputWriter.Close()
             CompressString = System.Convert.ToBase64String(outputStream.ToArray)
         Catch exp As Exception
 

@@ -45,7 +45,7 @@ Public Module MTestCommon
         End If
         chars = min_length + chars
 
-        For intRand = 0 To chars
+        For intRand = 0 To chars - 1
             ' Codes run 1..254, so the string never contains a null character.
             intChar = Int(254 * Rnd()) + 1
             generated_str = generated_str & Chr(intChar)
@@ -78,10 +78,7 @@ Public Module MTestCommon
         chars = max_length - min_length
         If chars <> 0 Then
             Randomize()
-            ' There is no Int() here, so assigning the Double to a Long rounds instead of
-            ' truncating. max_length can then be returned: 0 and 10 with Rnd() = 0.97 gives 9.7,
-            ' stored as 10.
-            chars = chars * Rnd()
+            chars = Int(chars * Rnd())
         End If
         chars = min_length + chars
 
