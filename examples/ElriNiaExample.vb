@@ -6,7 +6,7 @@ Module ElriNiaExample
     Private m_echo As String
 
     Sub Run()
-        ' CServer listens on the host's first address (127.0.0.1 here).
+        ' The server listens on the address it is given: here the host's first address.
         Dim address As String = Net.Dns.GetHostByName(Net.Dns.GetHostName).AddressList(0).ToString
         m_server = New ElriNia.CServer(address, 9401)
         AddHandler m_server.DataInEvent, AddressOf ServerDataIn
