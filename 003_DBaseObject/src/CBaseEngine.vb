@@ -127,7 +127,7 @@ Public Class CBaseEngine
                 Return result
             End If
             ' The reply is merged through LoadXML, so objects already held are replaced by id.
-            m_collection.LoadXML(in_dp.in_data)
+            result = m_collection.LoadXML(in_dp.in_data)
         End If
         Return result
     End Function
@@ -152,7 +152,9 @@ Public Class CBaseEngine
 
         If m_sync Is Nothing Then
             MsgBox("Not connected")
-            Exit Function
+            result.code = RESULT_CODES.RES_COMM_FAILURE
+            result.details = "Not connected"
+            Return result
         End If
         in_dp.engine = m_engine_name
         in_dp.directive = "ADD"
@@ -200,13 +202,13 @@ Public Class CBaseEngine
 
         ' The file name comes from the engine name, so engines with the same name share one file
         ' in the working directory.
-        m_collection.Save(m_engine_name & ".data")
+        Return m_collection.Save(m_engine_name & ".data")
 
     End Function
 
     Function LoadData() As result_struct
 
-        m_collection.Load(m_engine_name & ".data")
+        Return m_collection.Load(m_engine_name & ".data")
 
     End Function
 

@@ -112,6 +112,8 @@ Public Class CBasicCollection
         Dim new_object As Object
         Dim e As Exception
         Dim o As CBasicObject
+        Dim result As result_struct
+        Dim node_result As result_struct
 
         Try
             xml_doc = New XmlDocument
@@ -134,7 +136,9 @@ Public Class CBasicCollection
                 ' and LoadNode is called late-bound on the result.
                 new_object = Activator.CreateInstance(m_base_object_type)
 
-                new_object.LoadNode(xml_node)
+                ' An object that fails its validation is still added, and the failure is returned.
+                node_result = new_object.LoadNode(xml_node)
+                If node_result.code <> 0 Then result = node_result
                 ' Loaded objects go through Add, so each gets a fresh local version instead of
                 ' keeping one from the XML. An existing id is replaced rather than duplicated.
                 Add(CType(new_object, CBasicObject))
@@ -142,8 +146,12 @@ Public Class CBasicCollection
             m_delay_update = False
             Updated()
         Catch e
+            result.code = RESULT_CODES.RES_FAILURE_EXCEPTION
+            result.details = e.ToString
+        Finally
+            m_delay_update = False
         End Try
-
+        Return result
 
     End Function
 
@@ -304,6 +312,7 @@ Public Class CBasicCollection
                 ' cleared first.
                 result = LoadXML(xml, True)
             Catch e
+                FileClose(in_file)
                 result.code = RESULT_CODES.RES_FAILURE_EXCEPTION
                 result.details = e.ToString
             End Try

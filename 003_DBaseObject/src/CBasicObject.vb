@@ -102,11 +102,11 @@ Public Class CBasicObject
             xmldoc.LoadXml(in_data)
             ' get all my node
             xmlnode = xmldoc.SelectSingleNode("//NEW" & "/" & "MAIN")
-            LoadNode(xmlnode)
+            retval = LoadNode(xmlnode)
         Catch e As Exception
             ' Every exception ends up here with this code, including malformed XML and a missing
             ' NEW/MAIN element, since Node2Hash then throws on a Nothing node.
-            retval.code = RESULT_CODES.FAILURE_OUT_OF_MEMORY
+            retval.code = RESULT_CODES.XML_ERROR
             retval.details = e.ToString
         End Try
         Return retval
@@ -481,6 +481,7 @@ Public Class CBasicObject
             ' close the file
             FileClose(vhandle)
         Catch e As Exception
+            FileClose(vhandle)
             retval.code = RESULT_CODES.FAILURE_ILLEGAL_ARGUMENT
             retval.details = e.ToString
         End Try
@@ -518,6 +519,7 @@ exitload:
             ' close the file
             FileClose(vhandle)
         Catch e As Exception
+            FileClose(vhandle)
             retval.code = RESULT_CODES.FAILURE_ILLEGAL_ARGUMENT
             retval.details = e.ToString
         End Try

@@ -68,4 +68,59 @@ Imports CalleVo.RESULTS
         Assert.AreEqual(0, loaded.GetFromID(b.id).m_units.Count)
         Assert.Greater(New CRecord().id, a.id)
     End Sub
+
+    ''' <summary>
+    ''' A saved note without text fails its validation: loading it alone or in a collection says so.
+    ''' </summary>
+    <Test()> Public Sub InvalidNoteLoadFails()
+        Dim coll As New SyncNoteCollection, note As New SyncNote("")
+        coll.Add(note)
+        note.Save(IO.Path.Combine(m_folder, "NOTE.data"))
+        coll.Save(IO.Path.Combine(m_folder, "NOTE_COLLECTION.data"))
+        Assert.AreNotEqual(RESULT_CODES.RES_OK, New SyncNote().Load(IO.Path.Combine(m_folder, "NOTE.data")).code)
+        Assert.AreNotEqual(RESULT_CODES.RES_OK, New SyncNoteCollection().Load(IO.Path.Combine(m_folder, "NOTE_COLLECTION.data")).code)
+    End Sub
+
+    ''' <summary>
+    ''' A collection without an object type cannot create its element: the load fails, and later
+    ''' changes are still announced.
+    ''' </summary>
+    <Test()> Public Sub FailedLoadKeepsAnnouncingChanges()
+        Dim records As New CRecordCollection, coll As New CBasicCollection, changes As Integer
+        records.Add(New CRecord)
+        AddHandler coll.changed, Sub() changes += 1
+        Assert.AreNotEqual(RESULT_CODES.RES_OK, coll.LoadXML(records.GetXML()).code)
+        coll.Add(New CRecord)
+        Assert.AreEqual(1, changes)
+    End Sub
+
+    ''' <summary>
+    ''' An engine's data file missing, or a folder where it is to be written: both are reported.
+    ''' </summary>
+    <Test()> Public Sub EngineDataFailuresReported()
+        Dim engine As New SyncNoteEngine, folder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = m_folder
+        Try
+            Assert.AreNotEqual(RESULT_CODES.RES_OK, engine.LoadData().code)
+            IO.Directory.CreateDirectory("NOTES.data")
+            Assert.AreNotEqual(RESULT_CODES.RES_OK, engine.SaveData().code)
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An engine with no sync server does not send an add; its "Not connected" box is closed as it shows.
+    ''' </summary>
+    <Test()> Public Sub AddWithoutServerFails()
+        Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToArray()
+                                        frm.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Assert.AreEqual(RESULT_CODES.RES_COMM_FAILURE, New SyncNoteEngine().Add(New SyncNote("unsent")).code)
+        closer.Dispose()
+    End Sub
 End Class

@@ -49,6 +49,26 @@
         Assert.AreEqual(2, client_engine.the_collection.Count)
     End Sub
 
+    <Test()> Public Sub SyncOfInvalidNoteFails()
+        ' The server holds a note without text, which fails validation when the client loads it.
+        Dim server_engine As New SyncNoteEngine
+        server_engine.the_collection.Add(New SyncNote(""))
+        Dim client_engine As SyncNoteEngine = Connect(9315, server_engine)
+        Assert.AreNotEqual(CalleVo.RESULTS.RESULT_CODES.RES_OK, client_engine.RequestSync().code)
+    End Sub
+
+    <Test()> Public Sub UpdateReachesClient()
+        ' The server announces its new version, and the client pulls what it lacks.
+        Dim server_engine As New SyncNoteEngine
+        Dim client_engine As SyncNoteEngine = Connect(9314, server_engine)
+        server_engine.the_collection.Add(New SyncNote("announced"))
+        Dim time_out As New ElriNia.CTimeOut(5)
+        Do While client_engine.the_collection.Count = 0 And Not time_out.timed_out
+            Threading.Thread.Sleep(10)
+        Loop
+        Assert.AreEqual(1, client_engine.the_collection.Count)
+    End Sub
+
     <Test()> Public Sub RequestWithoutReply()
         ' No router on the server side, so the request is never answered.
         Dim client_engine As SyncNoteEngine = Connect(9313, Nothing)
@@ -64,6 +84,12 @@ Public Class SyncNote
     Public Sub New(ByVal text As String)
         m_text = text
     End Sub
+    ' A note is valid only with text.
+    Public Overrides Function Validator() As CalleVo.RESULTS.result_struct
+        Dim retval As CalleVo.RESULTS.result_struct
+        If m_text = "" Then retval.code = CalleVo.RESULTS.RESULT_CODES.FAILURE_ILLEGAL_ARGUMENT
+        Return retval
+    End Function
 End Class
 
 Public Class SyncNoteCollection
