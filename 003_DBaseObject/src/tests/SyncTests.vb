@@ -6,7 +6,7 @@
     Private m_server As ElriNia.CServer
 
     ''' <summary>
-    ''' Starts a server on the host's first address (where CServer listens), with a router for
+    ''' Starts a server on the host's first address (the address the client is given too), with a router for
     ''' server_engine unless it is Nothing, and returns a client engine connected to it.
     ''' </summary>
     Private Function Connect(ByVal port As Integer, ByVal server_engine As SyncNoteEngine) As SyncNoteEngine
