@@ -19,7 +19,6 @@ Public Class CHTMLObjectTemplater
     End Sub
 
     Public Function GetHTML() As String
-        Dim text As String
         Dim f_template As String = m_template
         Dim ret As String = ""
         Dim data_dic As Hashtable
@@ -79,8 +78,7 @@ Public Class CHTMLObjectTemplater
                 ' is inserted unchanged.
                 ret = f.Invoke(ret, data_dic)
             End If
-            text = f_template.Replace("zzz" & data_field & "zzz", ret)
-            f_template = text
+            f_template = f_template.Replace("zzz" & data_field & "zzz", ret)
         Next
         ' The main callback still runs, even when a required section has blanked the output.
         If found_critical Then f_template = ""
