@@ -212,8 +212,7 @@ Public Module FileLib
     '  OpenSaveDocument - returns the browser id (always 0)
     ' ================================================================================
     Public Function OpenSaveDocument(ByVal document_id As Integer, ByVal document_name As String) As Integer
-        Dim browser_id As Integer = 0
-        Return browser_id
+        Return 0
     End Function
     ''' <summary>
     ''' The copy is always recursive with overwrite. No result is assigned.
