@@ -220,11 +220,11 @@ Public Class CXML
 		Dim loop_detail As Integer
 		Dim result As RESULTS.result_struct
 		Dim xml_main As XmlElement
-		Dim i As Double
+		Dim start_time As Double
 
 		Dim top_level_found As Boolean
 
-		i = Timer
+		start_time = Timer
 
 		result.code = RESULTS.RESULT_CODES.RES_OK
 

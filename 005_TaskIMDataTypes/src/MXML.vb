@@ -338,14 +338,11 @@ Public Module MXML
 
         Dim my_xml As New CXML
         Dim my_result As New RESULTS.result_struct
-        Dim temp_array(,) As Object
 
         my_result = my_xml.SetXML(in_string)
         ' If SetXML fails, the caller gets Nothing.
         If my_result.code <> RESULTS.RESULT_CODES.RES_OK Then Exit Function
-        temp_array = my_xml.OldGetXMLArray(headers, section)
-
-        Return temp_array
+        Return my_xml.OldGetXMLArray(headers, section)
 
     End Function
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The library's jobs not covered by TestCXML: MXML round trips, CXML replies, GetResult and a drag.
+''' What the library does that TestCXML does not test: MXML round trips, CXML replies, GetResult and a drag.
 ''' </summary>
 <TestFixture()> Public Class TaskIMDataTypesTests
     <Test()> Public Sub Array2XML_XML2Array()
