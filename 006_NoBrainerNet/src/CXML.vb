@@ -53,7 +53,7 @@ Public Class CXML
 
     Function GetXMLSingleArray(Optional ByVal sub_tag As String = "") As Object()
         Dim retval() As Object
-        Dim item_inl As Integer = 0
+        Dim item_ind As Integer = 0
         ReDim retval(0)
         Try
             Dim my_main_node As XmlNode
@@ -83,8 +83,8 @@ Public Class CXML
             End If
 
             For Each my_column As XmlNode In my_main_node.ChildNodes
-                retval(item_inl) = URLDecode(my_column.InnerText)
-                item_inl += 1
+                retval(item_ind) = URLDecode(my_column.InnerText)
+                item_ind += 1
             Next
 
             If my_main_node.ChildNodes.Count = 0 Then
@@ -271,7 +271,7 @@ Public Class CXML
         retval.code = RESULTS.RESULT_CODES.SUCCESS
         If in_string <> "" Then
             retval = SetXML(in_string)
-            If retval.code <> 0 Then
+            If retval.code <> RESULTS.RESULT_CODES.SUCCESS Then
                 Return retval
             End If
 
@@ -280,12 +280,12 @@ Public Class CXML
 
         If Not m_data_hash_set_flag Then
             retval = XML2Hash(temp_hash, "MAIN", "")
-            If retval.code <> 0 Then Return retval
+            If retval.code <> RESULTS.RESULT_CODES.SUCCESS Then Return retval
         End If
         retval.details = m_data_hash("ERROR")
         retval.code = m_data_hash("ERROR_CODE")
 
-        If (retval.details <> "") And (retval.code = 0) Then
+        If (retval.details <> "") And (retval.code = RESULTS.RESULT_CODES.SUCCESS) Then
             retval.code = RESULTS.RESULT_CODES.FAILURE
         End If
 
@@ -296,11 +296,11 @@ Public Class CXML
         Dim retval As RESULTS.result_struct
 
         retval = SetXML(in_string)
-        If retval.code <> 0 Then Return retval
+        If retval.code <> RESULTS.RESULT_CODES.SUCCESS Then Return retval
         retval = XML2Hash(in_hash, "MAIN", "")
-        If retval.code <> 0 Then Return retval
+        If retval.code <> RESULTS.RESULT_CODES.SUCCESS Then Return retval
         retval = CheckError()
-        If retval.code <> 0 Then
+        If retval.code <> RESULTS.RESULT_CODES.SUCCESS Then
             Return retval
 
         End If
@@ -311,9 +311,9 @@ Public Class CXML
     Function GetURLMultiDataArray(ByVal in_string As String, ByVal headers() As String, ByRef data_hash As Hashtable, ByRef result As RESULTS.result_struct, ByVal tag_name As String, Optional ByVal no_loading As Boolean = False) As Object(,)
         Dim my_xml_object As New CXML
 
-        If result.code <> 0 Then Exit Function
+        If result.code <> RESULTS.RESULT_CODES.SUCCESS Then Exit Function
         result = SetXML(in_string)
-        If result.code <> 0 Then Exit Function
+        If result.code <> RESULTS.RESULT_CODES.SUCCESS Then Exit Function
         SetHeaders(headers)
         GetURLMultiDataArray = GetXMLMultiArray(tag_name)
         result = GetLastResult()
@@ -324,10 +324,10 @@ Public Class CXML
         Dim my_xml_object As New CXML
 
 
-        If result.code <> 0 Then Exit Function
+        If result.code <> RESULTS.RESULT_CODES.SUCCESS Then Exit Function
         result = SetXML(in_string)
 
-        If result.code <> 0 Then Exit Function
+        If result.code <> RESULTS.RESULT_CODES.SUCCESS Then Exit Function
         GetURLSingleDataArray = GetXMLSingleArray(tag_name)
         result = GetLastResult()
 
