@@ -92,9 +92,9 @@ Public Class MainForm
 
         Common.GetHTML()
 
-        Dim file As New frmBuildSite()
-        file.ShowDialog()
-        file.Dispose()
+        Dim frm As New frmBuildSite()
+        frm.ShowDialog()
+        frm.Dispose()
 
         OpenWebBrowser(g_url)
 

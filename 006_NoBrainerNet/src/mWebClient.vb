@@ -19,8 +19,8 @@ Public Module MWebClient
     Public Function DownloadFile(ByVal url As String, ByVal filename As String) As Boolean
         Dim success As Boolean = True
         Try
-            Dim file As New System.Net.WebClient
-            file.DownloadFile(url, filename)
+            Dim webClient As New System.Net.WebClient
+            webClient.DownloadFile(url, filename)
             success = True
         Catch ex As Exception
             success = False

@@ -3,7 +3,7 @@ Imports PropertyRental
 Module startupmain
     Public m_app_path As String = ""
     Sub Main()
-        m_app_path = Application.StartupPath.ToString & "\"
+        m_app_path = Application.StartupPath & "\"
         Common.InitVariables()
         Dim frm As New NoBrainerNet.frmCheckVersion
         frm.ShowDialog()
