@@ -95,7 +95,6 @@ namespace CXML
         /// </summary>
         public object[] GetXMLSingleArray(string sub_tag = "")
         {
-            XmlNode node;
             object[] result_array;
             int kk = 0;
             result_array = new object[1];
@@ -103,9 +102,8 @@ namespace CXML
             try
             {
                 // Find the main tag
-                foreach (XmlNode currentNode in m_xml.DocumentElement.ChildNodes)
+                foreach (XmlNode node in m_xml.DocumentElement.ChildNodes)
                 {
-                    node = currentNode;
                     if (Operators.CompareString(node.Name, "MAIN", false) == 0)
                     {
                         main_node = node;
@@ -116,10 +114,9 @@ namespace CXML
                 if (Operators.CompareString(sub_tag, "", false) != 0)
                 {
                     // sub_tag is not "" so we must move to MAIN->SUBTAG.
-                    foreach (XmlNode currentNode1 in main_node.ChildNodes)
+                    foreach (XmlNode node in main_node.ChildNodes)
                     {
                         // If no child matches sub_tag, MAIN itself stays selected.
-                        node = currentNode1;
                         if (Operators.CompareString(node.Name, sub_tag, false) == 0)
                         {
                             main_node = node;
@@ -130,15 +127,14 @@ namespace CXML
                 // Extract the values.
                 if (main_node.ChildNodes.Count > 0)
                 {
-                    result_array = new object[main_node.ChildNodes.Count - 1 + 1];
+                    result_array = new object[main_node.ChildNodes.Count];
                 }
                 else
                 {
                     result_array = new object[1];
                 }
-                foreach (XmlNode currentNode2 in main_node.ChildNodes)
+                foreach (XmlNode node in main_node.ChildNodes)
                 {
-                    node = currentNode2;
                     result_array[kk] = MXML.URLDecode(node.InnerText);
                     kk = kk + 1;
                 }
@@ -184,20 +180,20 @@ namespace CXML
                 if (Operators.CompareString(sub_tag, "", false) != 0)
                 {
                     // sub_tag is not "" so we must move to MAIN->SUBTAG.
-                    for (kk = 0; kk <= ((XmlNode)main_node).ChildNodes.Count - 1; kk++)
+                    for (kk = 0; kk <= main_node.ChildNodes.Count - 1; kk++)
                     {
-                        if (Operators.CompareString(((XmlNode)main_node).ChildNodes.Item(kk).Name, sub_tag, false) == 0)
+                        if (Operators.CompareString(main_node.ChildNodes.Item(kk).Name, sub_tag, false) == 0)
                         {
-                            main_node = (XmlElement)((XmlNode)main_node).ChildNodes.Item(kk);
+                            main_node = (XmlElement)main_node.ChildNodes.Item(kk);
                             break;
                         }
                     }
                 }
                 // Allocte the space required
-                if (((XmlNode)main_node).ChildNodes.Count > 0)
+                if (main_node.ChildNodes.Count > 0)
                 {
                     // Sized by the header table of the last SetHeaders call.
-                    result_array = new object[m_header_hash.Count - 1 + 1, ((XmlNode)main_node).ChildNodes.Count - 1 + 1];
+                    result_array = new object[m_header_hash.Count, main_node.ChildNodes.Count];
                 }
                 else
                 {
@@ -205,21 +201,21 @@ namespace CXML
                 }
                 // Extract the values.
                 for (jj = 0;
-                jj <= ((XmlNode)main_node).ChildNodes.Count - 1; jj++)
+                jj <= main_node.ChildNodes.Count - 1; jj++)
                 {
-                    for (ii = 0; ii <= ((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Count - 1; ii++)
+                    for (ii = 0; ii <= main_node.ChildNodes.Item(jj).ChildNodes.Count - 1; ii++)
                     {
                         // Installed check for header level - to ensure that the index exists.
-                        header_index = Conversions.ToInteger(m_header_hash[((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Item(ii).Name]);
+                        header_index = Conversions.ToInteger(m_header_hash[main_node.ChildNodes.Item(jj).ChildNodes.Item(ii).Name]);
                         // Data provided is not part of the required headers.  ie. extra data was provied in cxml that was not reqquired by client
                         if (header_index != 0)
                         {
-                            result_array[header_index - 1, jj] = MXML.URLDecode(((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Item(ii).InnerText);
+                            result_array[header_index - 1, jj] = MXML.URLDecode(main_node.ChildNodes.Item(jj).ChildNodes.Item(ii).InnerText);
                         }
                     }
                 }
                 // Handle the case were there are no values.  Returning an array with one empty element
-                if (((XmlNode)main_node).ChildNodes.Count == 0)
+                if (main_node.ChildNodes.Count == 0)
                     result_array = new object[1, 1];
             }
             catch (Exception ex)
@@ -270,10 +266,10 @@ namespace CXML
                 }
 
                 // Extract the values.
-                for (ii = 0; ii <= ((XmlNode)main_node).ChildNodes.Count - 1; ii++)
-                    data_hash[((XmlNode)main_node).ChildNodes.Item(ii).Name] = MXML.URLDecode(((XmlNode)main_node).ChildNodes.Item(ii).InnerText);
+                for (ii = 0; ii <= main_node.ChildNodes.Count - 1; ii++)
+                    data_hash[main_node.ChildNodes.Item(ii).Name] = MXML.URLDecode(main_node.ChildNodes.Item(ii).InnerText);
                 // Handle the caase were there are no values.
-                if (((XmlNode)main_node).ChildNodes.Count == 0)
+                if (main_node.ChildNodes.Count == 0)
                 {
                     result.code = RESULT_CODES.RESULT_ERROR;
                     // A section with no children returns RESULT_ERROR and puts this marker entry
@@ -317,7 +313,7 @@ namespace CXML
                     str_headers[kk] = headers[kk];
                 // Replaced below once MAIN is found; if headers is null this throws, and the catch
                 // returns a 1 by 1 array.
-                result_array = new object[Information.UBound(str_headers, 1) + 1, m_xml.DocumentElement.ChildNodes.Count - 1 + 1];
+                result_array = new object[Information.UBound(str_headers, 1) + 1, m_xml.DocumentElement.ChildNodes.Count];
                 for (kk = 1; kk <= Information.UBound(str_headers, 1) + 1; kk++)
                     header_hash[str_headers[kk - 1]] = Conversions.ToString(kk);
                 // Find the main tag
@@ -333,19 +329,19 @@ namespace CXML
                 if (Operators.CompareString(sub_tag, "", false) != 0)
                 {
                     // sub_tag is not "" so we must move to MAIN->SUBTAG.
-                    for (kk = 0; kk <= ((XmlNode)main_node).ChildNodes.Count - 1; kk++)
+                    for (kk = 0; kk <= main_node.ChildNodes.Count - 1; kk++)
                     {
-                        if (Operators.CompareString(((XmlNode)main_node).ChildNodes.Item(kk).Name, sub_tag, false) == 0)
+                        if (Operators.CompareString(main_node.ChildNodes.Item(kk).Name, sub_tag, false) == 0)
                         {
-                            main_node = (XmlElement)((XmlNode)main_node).ChildNodes.Item(kk);
+                            main_node = (XmlElement)main_node.ChildNodes.Item(kk);
                             break;
                         }
                     }
                 }
                 // Allocte the space required
-                if (((XmlNode)main_node).ChildNodes.Count > 0)
+                if (main_node.ChildNodes.Count > 0)
                 {
-                    result_array = new object[Information.UBound(str_headers, 1) + 1, ((XmlNode)main_node).ChildNodes.Count - 1 + 1];
+                    result_array = new object[Information.UBound(str_headers, 1) + 1, main_node.ChildNodes.Count];
                 }
                 else
                 {
@@ -353,21 +349,21 @@ namespace CXML
                 }
                 // Extract the values.
                 for (jj = 0;
-                jj <= ((XmlNode)main_node).ChildNodes.Count - 1; jj++)
+                jj <= main_node.ChildNodes.Count - 1; jj++)
                 {
-                    for (ii = 0; ii <= ((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Count - 1; ii++)
+                    for (ii = 0; ii <= main_node.ChildNodes.Item(jj).ChildNodes.Count - 1; ii++)
                     {
                         // Installed check for header level - to ensure that the index exists.
-                        header_index = Conversions.ToInteger(header_hash[((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Item(ii).Name]);
+                        header_index = Conversions.ToInteger(header_hash[main_node.ChildNodes.Item(jj).ChildNodes.Item(ii).Name]);
                         // Data provided is not part of the required headers.  ie. extra data was provied in cxml that was not reqquired by client
                         if (header_index != 0)
                         {
-                            result_array[header_index - 1, jj] = MXML.URLDecode(((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Item(ii).InnerText);
+                            result_array[header_index - 1, jj] = MXML.URLDecode(main_node.ChildNodes.Item(jj).ChildNodes.Item(ii).InnerText);
                         }
                     }
                 }
                 // Handle the case were there are no values.  Returning an array with one empty element
-                if (((XmlNode)main_node).ChildNodes.Count == 0)
+                if (main_node.ChildNodes.Count == 0)
                     result_array = new object[1, 1];
             }
             catch (Exception)
@@ -485,22 +481,22 @@ namespace CXML
                 if (Operators.CompareString(sub_tag, "", false) != 0)
                 {
                     // sub_tag is not "" so we must move to MAIN->SUBTAG.
-                    for (ii = 0; ii <= ((XmlNode)main_node).ChildNodes.Count - 1; ii++)
+                    for (ii = 0; ii <= main_node.ChildNodes.Count - 1; ii++)
                     {
-                        if (Operators.CompareString(((XmlNode)main_node).ChildNodes.Item(ii).Name, sub_tag, false) == 0)
+                        if (Operators.CompareString(main_node.ChildNodes.Item(ii).Name, sub_tag, false) == 0)
                         {
-                            main_node = (XmlElement)((XmlNode)main_node).ChildNodes.Item(ii);
+                            main_node = (XmlElement)main_node.ChildNodes.Item(ii);
                             break;
                         }
                     }
                 }
                 // Extract the values.
-                if (((XmlNode)main_node).ChildNodes.Count > 0)
+                if (main_node.ChildNodes.Count > 0)
                 {
-                    result_array = new string[((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Count - 1 + 1];
-                    for (kk = 0; kk <= ((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Count - 1; kk++)
+                    result_array = new string[main_node.ChildNodes.Item(jj).ChildNodes.Count];
+                    for (kk = 0; kk <= main_node.ChildNodes.Item(jj).ChildNodes.Count - 1; kk++)
                     {
-                        result_array[kk] = ((XmlNode)main_node).ChildNodes.Item(jj).ChildNodes.Item(kk).Name;
+                        result_array[kk] = main_node.ChildNodes.Item(jj).ChildNodes.Item(kk).Name;
                     }
                 }
             }
