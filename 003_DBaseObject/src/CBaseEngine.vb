@@ -44,13 +44,13 @@ Public Class CBaseEngine
 
         new_object = Activator.CreateInstance(m_collection.base_object_type)
         result = CType(new_object.LoadXML(in_xml), result_struct)
-        If result.code <> 0 Then
+        If result.code <> RESULT_CODES.RES_NO_ERROR Then
             Return result
         End If
 
         result = m_collection.Add(CType(new_object, CBasicObject))
 
-        If result.code <> 0 Then
+        If result.code <> RESULT_CODES.RES_NO_ERROR Then
             Return result
         End If
 
@@ -144,11 +144,11 @@ Public Class CBaseEngine
     ''' </summary>
     Overridable Function Add(ByVal obj As CBasicObject) As result_struct
 
-        Dim out_dp As CDataPackage
-        Dim in_dp As New CDataPackage
+        Dim in_dp As CDataPackage
+        Dim out_dp As New CDataPackage
         Dim result As result_struct
 
-        out_dp = New CDataPackage
+        in_dp = New CDataPackage
 
         If m_sync Is Nothing Then
             MsgBox("Not connected")
@@ -156,19 +156,19 @@ Public Class CBaseEngine
             result.details = "Not connected"
             Return result
         End If
-        in_dp.engine = m_engine_name
-        in_dp.directive = "ADD"
-        in_dp.out_data = MXML.AssembleXML("NEW", _
+        out_dp.engine = m_engine_name
+        out_dp.directive = "ADD"
+        out_dp.out_data = MXML.AssembleXML("NEW", _
             obj.GetXML, "")
-        in_dp.is_request = True
-        out_dp = m_sync.Send(in_dp)
+        out_dp.is_request = True
+        in_dp = m_sync.Send(out_dp)
 
 
-        If out_dp Is Nothing Then
+        If in_dp Is Nothing Then
             result.code = RESULT_CODES.RES_COMM_FAILURE
             result.details = "The in_dp was nothing"
         Else
-            result = out_dp.result
+            result = in_dp.result
             Return result
         End If
 

@@ -70,8 +70,6 @@ Public Class CBasicCollection
         Dim [cobj] As CBasicObject
         Dim xml As String
         Dim sb As New System.Text.StringBuilder
-        Dim in_xml As String
-        Dim in_group As String
 
 
         For Each [cobj] In Me
@@ -88,11 +86,9 @@ Public Class CBasicCollection
         Next [cobj]
 
         xml = sb.ToString
-        in_group = "COLLECTION"
-        in_xml = ""
-        xml = MXML.AssembleXML(in_group, xml, in_xml)
+        xml = MXML.AssembleXML("COLLECTION", xml, "")
 
-        Return xml.ToString
+        Return xml
     End Function
 
     Public Sub Clear()
@@ -138,7 +134,7 @@ Public Class CBasicCollection
 
                 ' An object that fails its validation is still added, and the failure is returned.
                 node_result = new_object.LoadNode(xml_node)
-                If node_result.code <> 0 Then result = node_result
+                If node_result.code <> RESULT_CODES.RES_NO_ERROR Then result = node_result
                 ' Loaded objects go through Add, so each gets a fresh local version instead of
                 ' keeping one from the XML. An existing id is replaced rather than duplicated.
                 Add(CType(new_object, CBasicObject))

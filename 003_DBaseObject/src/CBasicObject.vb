@@ -252,18 +252,14 @@ Public Class CBasicObject
             Catch e As Exception
             End Try
         Next
-        Dim tempresult As result_struct
         ' Validation runs only after every field is set, and its result is what the caller
         ' receives.
-        tempresult = Validator()
-        Return tempresult
+        Return Validator()
     End Function
 
     Overridable Function LoadNode(ByRef node As Xml.XmlNode) As result_struct
         Dim mydata As Hashtable = Node2Hash(node)
-        Dim retval As result_struct
-        retval = LoadHash(mydata)
-        Return retval
+        Return LoadHash(mydata)
     End Function
 
 

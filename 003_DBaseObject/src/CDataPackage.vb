@@ -65,7 +65,6 @@ Public Class CDataPackage
     Public ReadOnly Property xml() As String
         Get
             Dim hash As New Hashtable
-            Dim out_data As String = ""
             ' Only these five fields are written, out_data as DATA (the receiver's in_data);
             ' in_data, user_code, mess_type, is_request and send_to_all_clients are not.
             hash.Item("ENGINE") = m_engine
@@ -74,8 +73,7 @@ Public Class CDataPackage
             hash.Item("DATA") = Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(m_out_data))
             hash.Item("CLIENT_ID") = m_client_id
 
-            out_data = MXML.AssembleXML("TRANMISSION", MXML.BuildXML(hash, ""), "", "")
-            Return out_data
+            Return MXML.AssembleXML("TRANMISSION", MXML.BuildXML(hash, ""), "", "")
         End Get
     End Property
 
