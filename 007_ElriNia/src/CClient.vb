@@ -18,7 +18,7 @@ Public Class CClient
     Private m_client As TcpClient
     Private m_comm_id As Integer
     Private m_assemble_data As New System.Text.StringBuilder
-    Private m_new_data(64000) As Byte
+    Private m_new_data(CommonComm.DATA_SIZE) As Byte
     Private m_connect_retries As Integer
     Private m_address As String
     Private m_port As Integer
@@ -82,7 +82,7 @@ Public Class CClient
 
     Public Sub New(ByVal client As TcpClient)
         m_is_server = True
-        client.ReceiveBufferSize = 64000
+        client.ReceiveBufferSize = CommonComm.DATA_SIZE
         m_connection_number_factory += 1
         m_client_id = m_connection_number_factory
         m_client = client
@@ -109,9 +109,9 @@ Public Class CClient
 
         Try
             m_client = New TcpClient(m_address, m_port)
-            m_client.ReceiveBufferSize = 64000
+            m_client.ReceiveBufferSize = CommonComm.DATA_SIZE
             m_client.ReceiveTimeout = 5000
-            m_client.GetStream.BeginRead(m_new_data, 0, 64000, AddressOf DoRead, Nothing)
+            m_client.GetStream.BeginRead(m_new_data, 0, CommonComm.DATA_SIZE, AddressOf DoRead, Nothing)
             Thread.Sleep(1000)
 
             m_connection_status = STATUS_TYPES.CONNECTED
@@ -124,7 +124,7 @@ Public Class CClient
     End Sub
 
     Public Sub Start()
-        m_client.GetStream.BeginRead(m_new_data, 0, 64000, AddressOf DoRead, Nothing)
+        m_client.GetStream.BeginRead(m_new_data, 0, CommonComm.DATA_SIZE, AddressOf DoRead, Nothing)
     End Sub
 
     Public Sub Disconnect()
@@ -185,7 +185,7 @@ Public Class CClient
             If data_in <> "" Then m_assemble_data.Append(data_in)
 
             SyncLock m_client.GetStream()
-                m_client.GetStream.BeginRead(m_new_data, 0, 64000, AddressOf DoRead, Nothing)
+                m_client.GetStream.BeginRead(m_new_data, 0, CommonComm.DATA_SIZE, AddressOf DoRead, Nothing)
             End SyncLock
 
         Catch ex As Exception
@@ -229,7 +229,7 @@ Public Class CClient
     Public Function ExtractPackages(ByRef data As String) As Collection
         Dim return_val As New Collection
         Dim ua As Integer
-        Dim comm_id As String = ""
+        Dim package_data As String = ""
         Dim comm_id_int As Integer = 0
 
         If InStr(data, ":::") < 1 Then Return return_val
@@ -240,9 +240,9 @@ Public Class CClient
             Dim data_split() As String = Split(packages(ua), ":")
             If data_split.Length = 2 Then
                 Try
-                    comm_id = data_split(0)
+                    package_data = data_split(0)
                     comm_id_int = CInt(data_split(1))
-                    Dim package As New CPackage(comm_id_int, comm_id)
+                    Dim package As New CPackage(comm_id_int, package_data)
                     If package.data <> "" Then return_val.Add(package)
                 Catch ex As Exception
                 End Try

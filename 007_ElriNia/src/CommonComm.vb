@@ -271,9 +271,9 @@ Public Module CommonComm
         If Not m_compress Then Return System.Text.Encoding.Default.GetString(System.Convert.FromBase64String(buffer))
         Dim start_time As Double = DateAndTime.Timer
         Try
-            Dim outputStream As New IO.MemoryStream(System.Convert.FromBase64String(buffer))
+            Dim inputStream As New IO.MemoryStream(System.Convert.FromBase64String(buffer))
 
-            Dim inputComp As New C1ZStreamReader(outputStream)
+            Dim inputComp As New C1ZStreamReader(inputStream)
             ' StreamReader reads UTF-8 by default, which matches the StreamWriter used in
             ' CompressString.
             Dim inputReader As New IO.StreamReader(inputComp)
