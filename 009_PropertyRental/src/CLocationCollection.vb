@@ -46,21 +46,21 @@ Public Class CLocationCollection
         ''' map image from g_images.
         ''' </summary>
         Public Overrides Sub Remove()
-            For Each unit_id As Integer In m_properties
-                g_properties.Remove(unit_id)
+            For Each property_id As Integer In m_properties
+                g_properties.Remove(property_id)
             Next
             g_images.Remove(m_map)
         End Sub
         ''' <summary>
-        ''' Rebuilds the list without any entry equal to unit_id, so duplicates are all removed.
+        ''' Rebuilds the list without any entry equal to removed_id, so duplicates are all removed.
         ''' Unlike AddProperty, it does not call Updated.
         ''' </summary>
-        Public Sub RemoveProperty(ByVal unit_id As Integer)
+        Public Sub RemoveProperty(ByVal removed_id As Integer)
             Dim property_id As Integer
             Dim tmp As New Collection
 
             For Each property_id In m_properties
-                If property_id <> unit_id Then
+                If property_id <> removed_id Then
                     tmp.Add(property_id)
                 End If
             Next

@@ -246,7 +246,7 @@ Public Sub InitVariables()
         frm.AppendDetails("Contact Info. Generated.")
 
         Application.DoEvents()
-        AboutArea()
+        CreateAboutAreaPage()
         frm.AppendDetails("About Area Generated.")
 
         Application.DoEvents()
@@ -480,7 +480,7 @@ Public Sub InitVariables()
 #End Region
 
 #Region "About Area"
-    Private Sub AboutArea()
+    Private Sub CreateAboutAreaPage()
         Dim str_info_template_text As String
         Dim str_template_name As String 'used for loading the template
         Dim html_info_template As TorviBex.CHTMLObjectTemplater
