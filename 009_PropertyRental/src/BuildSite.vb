@@ -151,7 +151,7 @@ Public Class CSendFiles
             End Get
         End Property
 
-        Public ReadOnly Property name() As String
+        Public ReadOnly Property dirname() As String
             Get
                 Return m_dirname
             End Get
@@ -168,10 +168,10 @@ Public Class CSendFiles
     End Sub
 
     ''' <summary>
-    ''' The name argument is the directory tag, not the file name.
+    ''' The dirname argument is the directory tag, not the file name.
     ''' </summary>
-    Public Sub AddFile(ByVal filename As String, ByVal name As String)
-        Dim file As New CSendFile(filename, name)
+    Public Sub AddFile(ByVal filename As String, ByVal dirname As String)
+        Dim file As New CSendFile(filename, dirname)
         m_files.Add(file)
     End Sub
 
@@ -204,13 +204,9 @@ Public Class CSendFiles
                 params("USERNAME") = m_username
                 params("CODE") = m_code
                 params("FILENAME") = sFile
-                params("DIRNAME") = file.name
+                params("DIRNAME") = file.dirname
 
-                Dim sXML_headers, sXML_params As String
-
-                sXML_headers = "NEW"
-                sXML_params = MXML.BuildXML(params, "")
-                result = MXML.AssembleXML(sXML_headers, sXML_params, "", "")
+                result = MXML.AssembleXML("NEW", MXML.BuildXML(params, ""), "", "")
                 ' Base64 has no spaces, so the receiving side can turn spaces back into "+".
                 result = Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(result)).Replace("+", " ")
                 objClient.QueryString.Add("XML_DATA", result)
