@@ -63,9 +63,7 @@ Public Class CImageCollection
         Public Function GetImage() As Bitmap
             Dim obj As ImageObject = Me.GetImageObject
 
-            Dim obj_image As Bitmap = obj.GetImage()
-
-            Return (obj_image)
+            Return (obj.GetImage())
         End Function
 
 
@@ -106,16 +104,13 @@ Public Class CImageCollection
 
             Public Function GetImage() As Bitmap
                 Dim filename As String = g_this_plugin_app_path & "data\" & CStr(m_id) & ".jpg"
-                Dim img As Bitmap
 
                 ' Returns Nothing when no file is stored for this id.
                 If Not System.IO.File.Exists(filename) Then Exit Function
 
                 ' Bitmap.FromFile keeps the file locked for as long as the bitmap exists.
                 ' GDI+ opens the file itself, past MONO_IOMAP, so the backslashes are made the system's separator.
-                img = CType(Bitmap.FromFile(filename.Replace("\"c, IO.Path.DirectorySeparatorChar)), Bitmap)
-
-                Return (img)
+                Return CType(Bitmap.FromFile(filename.Replace("\"c, IO.Path.DirectorySeparatorChar)), Bitmap)
             End Function
 
 

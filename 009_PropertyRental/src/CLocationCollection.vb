@@ -119,8 +119,7 @@ Public Class CLocationCollection
         ''' </summary>
         Public ReadOnly Property map() As CImageCollection.CImage
             Get
-                Dim obj As CImageCollection.CImage = CType(g_images.GetFromID(m_map), CImageCollection.CImage)
-                Return (obj)
+                Return CType(g_images.GetFromID(m_map), CImageCollection.CImage)
             End Get
         End Property
         Public Property properties() As Collection

@@ -30,7 +30,7 @@ Public Class CUnitCollection
     Next
     the_xml = buffer.ToString
     the_xml = MXML.AssembleXML("COLLECTION", the_xml)
-    Return the_xml.ToString
+    Return the_xml
   End Function
 
   Public Class CUnit

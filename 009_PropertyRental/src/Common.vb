@@ -54,8 +54,8 @@ Public Module Common
 ''' are appended directly.
 ''' </summary>
 Public Sub InitVariables()
-        g_this_plugin_app_path = Application.StartupPath.ToString & "\PropertyRental\"
-        g_app_path = Application.StartupPath.ToString & "\"
+        g_this_plugin_app_path = Application.StartupPath & "\PropertyRental\"
+        g_app_path = Application.StartupPath & "\"
         ' NoBrainerNet.exe.config may name other addresses; unset, the values above stay.
         Dim settings As System.Collections.Specialized.NameValueCollection = System.Configuration.ConfigurationManager.AppSettings
         If settings("g_solmefen") <> "" Then g_solmefen = settings("g_solmefen")

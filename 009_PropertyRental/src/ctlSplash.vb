@@ -74,7 +74,7 @@ Public Class ctlSplash
 
         Try
             Dim asmb As Assembly = Assembly.GetExecutingAssembly
-            Dim default_namespace As String = asmb.GetName().Name.ToString
+            Dim default_namespace As String = asmb.GetName().Name
 
             ' If this resource is absent, contents stays Nothing and the help label ends up empty.
             Dim stream As System.IO.Stream = asmb.GetManifestResourceStream("PropertyRental.Splash.txt")

@@ -48,7 +48,7 @@ Public Class ctlTree
 
         Try
             Dim myAssembly As Assembly = Assembly.GetExecutingAssembly()
-            sAssemblyName = myAssembly.GetName.Name.ToString
+            sAssemblyName = myAssembly.GetName.Name
             myStream = myAssembly.GetManifestResourceStream("PropertyRental.Tree.txt")
             If Not myStream Is Nothing Then
                 myStreamReader = New StreamReader(myStream)
