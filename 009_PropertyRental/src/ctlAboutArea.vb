@@ -11,7 +11,7 @@ Public Class ctlAboutArea
         g_about_area.details = txtDetails.Text
     End Sub
 
-    Private Sub ctlNews_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ctlAboutArea_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler g_about_area.changed, AddressOf DetailsChanged
         ' Filling the box raises TextChanged when the stored text differs, so loading non-empty
         ' details also enables the page.

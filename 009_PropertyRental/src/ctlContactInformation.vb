@@ -15,7 +15,7 @@ Public Class ctlContactInformation
     ''' Subscribing first, then filling, keeps the box in step with the stored text from the moment
     ''' the panel loads.
     ''' </summary>
-    Private Sub ctlNews_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ctlContactInformation_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler g_contact_information.changed, AddressOf DetailsChanged
         DetailsChanged()
     End Sub

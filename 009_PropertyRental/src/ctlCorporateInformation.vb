@@ -15,7 +15,7 @@ Public Class ctlCorporateInformation
         g_corporate_information.details = Me.txtDetails.Text
     End Sub
 
-    Private Sub ctlNews_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ctlCorporateInformation_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler g_corporate_information.changed, AddressOf DetailsChanged
         DetailsChanged()
     End Sub

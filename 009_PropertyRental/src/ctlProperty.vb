@@ -103,8 +103,8 @@ Public Class ctlProperty
         Next
         If chkIncluded.Items.Count > 0 Then
             For i As Integer = 0 To chkIncluded.Items.Count - 1
-                Dim check_box As CPropertyIncludesCollection.CPropertyInclude = CType(chkIncluded.Items(i), CPropertyIncludesCollection.CPropertyInclude)
-                If m_property.CheckIncluded(check_box.id) Then
+                Dim include As CPropertyIncludesCollection.CPropertyInclude = CType(chkIncluded.Items(i), CPropertyIncludesCollection.CPropertyInclude)
+                If m_property.CheckIncluded(include.id) Then
                     chkIncluded.SetItemChecked(i, True)
                 Else
                     chkIncluded.SetItemChecked(i, False)
@@ -113,8 +113,8 @@ Public Class ctlProperty
         End If
         If chkListNotIncluded.Items.Count > 0 Then
             For i As Integer = 0 To chkListNotIncluded.Items.Count - 1
-                Dim check_box As CPropertyIncludesCollection.CPropertyInclude = CType(chkListNotIncluded.Items(i), CPropertyIncludesCollection.CPropertyInclude)
-                If m_property.CheckNotIncluded(check_box.id) Then
+                Dim include As CPropertyIncludesCollection.CPropertyInclude = CType(chkListNotIncluded.Items(i), CPropertyIncludesCollection.CPropertyInclude)
+                If m_property.CheckNotIncluded(include.id) Then
                     chkListNotIncluded.SetItemChecked(i, True)
                 Else
                     chkListNotIncluded.SetItemChecked(i, False)

@@ -10,7 +10,7 @@ Public Class frmPropertyIncludes
         g_property_includes.AddInclude(txtName.Text)
     End Sub
 
-    Private Sub frmUnitIncludes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPropertyIncludes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler g_property_includes.changed, AddressOf IncludesChanged
         IncludesChanged()
     End Sub

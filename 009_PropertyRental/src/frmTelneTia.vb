@@ -1,6 +1,6 @@
 Public Class frmTelneTia
 
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
 
@@ -93,7 +93,7 @@ Public Class frmTelneTia
         Return response
     End Function
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkTelneTia.LinkClicked
+    Private Sub lnkTelneTia_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkTelneTia.LinkClicked
     End Sub
 
 End Class
