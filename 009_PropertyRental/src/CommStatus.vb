@@ -1,4 +1,4 @@
-Module commmm
+Module CommStatus
 
     ''' <summary>
     ''' Shared status notifier; CComm sets its status around every send attempt.
