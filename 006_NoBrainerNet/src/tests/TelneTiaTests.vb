@@ -116,7 +116,8 @@ Imports NUnit.Framework
         If Not ended Then program.Kill()
         Assert.IsTrue(ended)
         Assert.AreEqual(0, program.ExitCode)
-        Assert.AreEqual("", program.StandardError.ReadToEnd())
+        ' Mono's X11 layer now and then warns that it could not set the X locale modifiers; that line is Mono's, not the program's.
+        Assert.AreEqual("", program.StandardError.ReadToEnd().Replace("Could not set X locale modifiers" & vbLf, ""))
     End Sub
 
     ''' <summary>
